@@ -1,0 +1,8 @@
+Public NotInheritable Class GradientFill
+
+    Public Enum FillDirection As Integer
+        LeftToRight = 0
+        TopToBottom = 1
+    End Enum
+
+End Class
