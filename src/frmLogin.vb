@@ -166,7 +166,7 @@ Public Class frmLogin
 
             Dim webRequestUrl As String
 
-            webRequestUrl = "https://api.dialer-service.example/secureapi/signin/signin.php"
+            webRequestUrl = ServerBase & "/secureapi/signin/signin.php"
 
             ''send and get responce
             responseText = PostWebData(webRequestUrl, requestString)
