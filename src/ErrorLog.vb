@@ -7,7 +7,7 @@ Imports Microsoft.WindowsCE.Forms
 
 Public Class ErrorLog
     Friend Shared Sub Append(ByVal [message] As String, ByVal [stacktrace] As String)
-        Dim FilePath As String = String.Format("{0}\ErrorLog.txt", Path.GetDirectoryName(Assembly.GetExecutingAssembly.GetName.CodeBase))
+        Dim FilePath As String = String.Format("{0}\ErrorLog.txt", Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location))
 
         If File.Exists(FilePath) Then
             Dim FileInformation As New FileInfo(FilePath)
@@ -25,7 +25,7 @@ Public Class ErrorLog
     End Sub
 
     Friend Shared Sub WriteText(ByVal Type As String, ByVal Text As String)
-        Dim FilePath As String = String.Format("{0}\Information.txt", Path.GetDirectoryName(Assembly.GetExecutingAssembly.GetName.CodeBase))
+        Dim FilePath As String = String.Format("{0}\Information.txt", Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location))
 
         If File.Exists(FilePath) Then
             Dim FileInformation As New FileInfo(FilePath)
