@@ -70,7 +70,7 @@ Public Class frmCall
         ' handler keeps the form open during the call.
         CallBy_Callback = False
         IsOutGoingCall = True
-        picCallStatus.Image = New Bitmap(sAppPath & "\Images\list_call" & sVGA & ".png")
+        picCallStatus.Image = New Bitmap(sAppPath & "/Images/list_call" & sVGA & ".png")
         gfbCallEnd.Visible = False
         gfbHold.Visible = False
         Dim i As Integer
@@ -154,7 +154,7 @@ Public Class frmCall
             _fHome.Show()
             _fHome.InitialHomeView()
             TimerCallDuration.Enabled = False
-            TimerCallDuration.Interval = 0
+            TimerCallDuration.Interval = 1
         End If
     End Sub
 
@@ -192,7 +192,7 @@ Public Class frmCall
             _fHome.Show()
             _fHome.InitialHomeView()
             TimerIncoming.Enabled = False
-            TimerIncoming.Interval = 0
+            TimerIncoming.Interval = 1
         End If
 
     End Sub
@@ -206,7 +206,7 @@ Public Class frmCall
             ' call is torn down.
             m_SoundPlayer.Stop()
             _fCall.TimerIncoming.Enabled = False
-            _fCall.TimerIncoming.Interval = 0
+            _fCall.TimerIncoming.Interval = 1
             gCallDuration = 0
             DestroyCall()
         End If
@@ -223,9 +223,9 @@ Public Class frmCall
                 IsIncomingCall = False
             End If
             TimerCallDuration.Enabled = False
-            TimerCallDuration.Interval = 0
+            TimerCallDuration.Interval = 1
             TimerIncoming.Enabled = False
-            TimerIncoming.Interval = 0
+            TimerIncoming.Interval = 1
             _fHome.InitialHomeView()
             _fHome.Show()
             _fCall.Hide()
@@ -334,7 +334,7 @@ Public Class frmCall
         End If
         CallType = Trim(CallOptions(e.Index))
         img = New Bitmap(20, 20)
-        outImage = New Bitmap(sAppPath & "\Images\list_separator_line.png")
+        outImage = New Bitmap(sAppPath & "/Images/list_separator_line.png")
         imgattr.SetColorKey(img.GetPixel(0, 0), img.GetPixel(0, 0))
         ' The title height is measured once, from the first item drawn, and reused after that.
         If m_TitleHeight = 0 Then
@@ -400,7 +400,7 @@ SkipDraw:
             AfterCallBanner.IsVisible = False
 
             IsOutGoingCall = True
-            picCallStatus.Image = New Bitmap(sAppPath & "\Images\list_call" & sVGA & ".png")
+            picCallStatus.Image = New Bitmap(sAppPath & "/Images/list_call" & sVGA & ".png")
             gfbCallEnd.Visible = True
             gfbHold.Visible = False
             _fCall.Refresh()

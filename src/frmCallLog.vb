@@ -194,14 +194,14 @@ Public Class frmCallLog
         End If
 
         If m_CallType = "OUT" Then
-            img = New Bitmap(sAppPath & "\Images\list_call_outgoing" & sVGA & ".png")
+            img = New Bitmap(sAppPath & "/Images/list_call_outgoing" & sVGA & ".png")
         ElseIf m_CallType = "IN" Then
-            img = New Bitmap(sAppPath & "\Images\list_call_incoming" & sVGA & ".png")
+            img = New Bitmap(sAppPath & "/Images/list_call_incoming" & sVGA & ".png")
         ElseIf m_CallType = "MISS" Then
-            img = New Bitmap(sAppPath & "\Images\list_call_missed" & sVGA & ".png")
+            img = New Bitmap(sAppPath & "/Images/list_call_missed" & sVGA & ".png")
         End If
 
-        separator = New Bitmap(sAppPath & "\Images\list_separator_line.png")
+        separator = New Bitmap(sAppPath & "/Images/list_separator_line.png")
 
         ' Pixels that match the icon's top-left colour are not drawn, so that corner colour acts
         ' as the transparent background.

@@ -244,7 +244,7 @@ Public Class frmContacts
         End If
         strName = ListBoxContacts.Items(e.Index).Text
         imgNumber = New Bitmap(1, 1)
-        imgSelect = New Bitmap(sAppPath & "\Images\list_separator_line.png")
+        imgSelect = New Bitmap(sAppPath & "/Images/list_separator_line.png")
         Dim nColor As Color = imgNumber.GetPixel(0, 0)
         imageAttr.SetColorKey(nColor, nColor)
         ' Measured on the first item drawn and then kept. The field is shared with the call
@@ -407,13 +407,13 @@ Public Class frmContacts
         i = strName.IndexOf("to")
         If i <> -1 Then
             strNumber = ListBoxContactCallOptions.Items(e.Index).Text
-            imgNumber = New Bitmap(sAppPath & "\Images\list_sms" & sVGA & ".png")
+            imgNumber = New Bitmap(sAppPath & "/Images/list_sms" & sVGA & ".png")
         Else
             ' Call lines come first, so e.Index is also their index in sNumberType.
             strNumber = "Call " & sNumberType(e.Index) & " " & ListBoxContactCallOptions.Items(e.Index).Text
-            imgNumber = New Bitmap(sAppPath & "\Images\list_call" & sVGA & ".png")
+            imgNumber = New Bitmap(sAppPath & "/Images/list_call" & sVGA & ".png")
         End If
-        imgSelect = New Bitmap(sAppPath & "\Images\list_separator_line.png")
+        imgSelect = New Bitmap(sAppPath & "/Images/list_separator_line.png")
         ' The colour of the image's top-left pixel is drawn as transparent.
         Dim nColor As Color = imgNumber.GetPixel(0, 0)
         imageAttr.SetColorKey(nColor, nColor)

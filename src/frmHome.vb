@@ -275,7 +275,7 @@ Public Class frmHome
             picadver.Top = ((Panel2.ClientRectangle.Height / 2) - (picadver.Height / 2))
             picadver.Left = ((Panel2.ClientRectangle.Width / 2) - (picadver.Width / 2))
             _fHome.AdInfoTimer.Enabled = False
-            _fHome.AdInfoTimer.Interval = 0
+            _fHome.AdInfoTimer.Interval = 1
 
             LogDebugT("AdInfoTimer_Tick() : done")
 
@@ -299,7 +299,7 @@ Public Class frmHome
             LogDebugT("VersionInfoTimer_Tick() : gVersionInfo=" & gVersionInfo)
 
             _fHome.VersionInfoTimer.Enabled = False
-            _fHome.VersionInfoTimer.Interval = 0
+            _fHome.VersionInfoTimer.Interval = 1
 
             Select Case gVersionRequired
                 Case VersionComparison.Same 'Nothing to do afterall
@@ -348,7 +348,7 @@ Public Class frmHome
 
             DestroyCall()
 
-            _fHome.picLogin.Image = New Bitmap(sAppPath & "\Images\list_status_noconnection" & sVGA & ".png")
+            _fHome.picLogin.Image = New Bitmap(sAppPath & "/Images/list_status_noconnection" & sVGA & ".png")
             _fHome.lblLoginStatus.Text = "No Connectivity"
             _fHome.lblLoginStatus.ForeColor = Color.FromArgb(250, 64, 64)
 
@@ -432,14 +432,14 @@ Public Class frmHome
 
         Select Case e.Index
             Case 0
-                itemBitMap = New Bitmap(sAppPath & "\Images\list_call" & sVGA & ".png")
+                itemBitMap = New Bitmap(sAppPath & "/Images/list_call" & sVGA & ".png")
             Case 1
-                itemBitMap = New Bitmap(sAppPath & "\Images\list_service_wallpaper" & sVGA & ".png")
+                itemBitMap = New Bitmap(sAppPath & "/Images/list_service_wallpaper" & sVGA & ".png")
             Case 2
-                itemBitMap = New Bitmap(sAppPath & "\Images\list_sms" & sVGA & ".png")
+                itemBitMap = New Bitmap(sAppPath & "/Images/list_sms" & sVGA & ".png")
         End Select
 
-        Bmp2 = New Bitmap(sAppPath & "\Images\list_separator_line.png")
+        Bmp2 = New Bitmap(sAppPath & "/Images/list_separator_line.png")
 
         ' The top-left pixel of each icon is taken as the transparent colour.
         Dim c As Color = itemBitMap.GetPixel(0, 0)
@@ -514,8 +514,8 @@ Public Class frmHome
             picVoiceMesg.Size = New Size(40, 40)
             picCallForward.Size = New Size(40, 40)
 
-            picCalllog.Image = New Bitmap(sAppPath & "\Images\list_calllog_vga.png")
-            picVoiceMesg.Image = New Bitmap(sAppPath & "\Images\list_sms_vga.png")
+            picCalllog.Image = New Bitmap(sAppPath & "/Images/list_calllog_vga.png")
+            picVoiceMesg.Image = New Bitmap(sAppPath & "/Images/list_sms_vga.png")
         End If
 
         Dim iHeight As Int32 = (b.WorkingArea.Height - iOffset)

@@ -68,11 +68,11 @@ Public Class frmSMS
         gfbInsertMessage.FillDirection = GradientFill.FillDirection.TopToBottom
         gfbInsert.FillDirection = GradientFill.FillDirection.TopToBottom
         Cursor.Current = Cursors.Default
-        picClear.Image = New Bitmap(sAppPath & "\Images\icon_clear" & sVGA & ".png")
+        picClear.Image = New Bitmap(sAppPath & "/Images/icon_clear" & sVGA & ".png")
 
-        picEnterRecipient.Image = New Bitmap(sAppPath & "\Images\icon_correct" & sVGA & ".png")
+        picEnterRecipient.Image = New Bitmap(sAppPath & "/Images/icon_correct" & sVGA & ".png")
 
-        picAddSMSContact.Image = New Bitmap(sAppPath & "\Images\icon_sms_addrecipient" & sVGA & ".png")
+        picAddSMSContact.Image = New Bitmap(sAppPath & "/Images/icon_sms_addrecipient" & sVGA & ".png")
     End Sub
 
     Sub Click_SMS(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -122,7 +122,7 @@ Public Class frmSMS
 
         With pic
             .Name = "picClear" & indexRecipient
-            .Image = New Bitmap(sAppPath & "\Images\icon_clear" & sVGA & ".png")
+            .Image = New Bitmap(sAppPath & "/Images/icon_clear" & sVGA & ".png")
             .Left = 2
             .Width = 20 + m_Size
             .Height = 20 + m_Size
@@ -729,13 +729,13 @@ Public Class frmSMS
             picAddSMSContact.Size = New Size(40, 40)
 
             picBack.Size = New Size(40, 40)
-            picBack.Image = New Bitmap(sAppPath & "\Images\icon_back_vga.png")
+            picBack.Image = New Bitmap(sAppPath & "/Images/icon_back_vga.png")
 
             picbackInsertText.Size = New Size(40, 40)
-            picbackInsertText.Image = New Bitmap(sAppPath & "\Images\icon_back_vga.png")
+            picbackInsertText.Image = New Bitmap(sAppPath & "/Images/icon_back_vga.png")
 
             picBackDetail.Size = New Size(40, 40)
-            picBackDetail.Image = New Bitmap(sAppPath & "\Images\icon_back_vga.png")
+            picBackDetail.Image = New Bitmap(sAppPath & "/Images/icon_back_vga.png")
 
         End If
 
@@ -779,8 +779,8 @@ Public Class frmSMS
         sMesgSent = CDate(ds.Tables("SMS").Rows(e.Index).Item("Text_Time")).ToString("dd-MMM-yy hh:mm tt")
 
 
-        Dim bmpNi As New Bitmap(sAppPath & "\Images\list_sms" & sVGA & ".png")
-        Dim bmpR As New Bitmap(sAppPath & "\Images\list_separator_line.png")
+        Dim bmpNi As New Bitmap(sAppPath & "/Images/list_sms" & sVGA & ".png")
+        Dim bmpR As New Bitmap(sAppPath & "/Images/list_separator_line.png")
         ' The icon's top-left pixel colour is keyed out, so that colour draws as transparent.
         Dim c As Color = bmpNi.GetPixel(0, 0)
 
@@ -830,7 +830,7 @@ Public Class frmSMS
         sMesgText = ListBoxContacts.Items(e.Index).Text
 
         Dim bmpCar As New Bitmap(1, 1)
-        Dim bmpR As New Bitmap(sAppPath & "\Images\list_separator_line.png")
+        Dim bmpR As New Bitmap(sAppPath & "/Images/list_separator_line.png")
         Dim c As Color = bmpCar.GetPixel(0, 0)
 
         myImageAttr.SetColorKey(c, c)

@@ -71,7 +71,7 @@ Public Class frmServices
         End If
         title = Trim(ServicesOptions(e.Index))
         ' Every row uses this same icon. Its top-left pixel is treated as the transparent colour.
-        Dim bitItem As Bitmap = New Bitmap(sAppPath & "\Images\list_service_music" & sVGA & ".png")
+        Dim bitItem As Bitmap = New Bitmap(sAppPath & "/Images/list_service_music" & sVGA & ".png")
         Dim tColor As Color = bitItem.GetPixel(0, 0)
         img.SetColorKey(tColor, tColor)
         ' The title height is measured only on the first draw.

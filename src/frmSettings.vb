@@ -681,8 +681,8 @@ Public Class frmSettings
         ItemName = Trim(SettingOptions(e.Index))
 
 
-        Dim imgItem As New Bitmap(sAppPath + "\Images\list_settings" & sVGA & ".png")
-        Dim picSeperatorLine As New Bitmap(sAppPath + "\Images\list_separator_line.png")
+        Dim imgItem As New Bitmap(sAppPath + "/Images/list_settings" & sVGA & ".png")
+        Dim picSeperatorLine As New Bitmap(sAppPath + "/Images/list_separator_line.png")
 
         Dim testPixel As Color = imgItem.GetPixel(0, 0)
         ip.SetColorKey(testPixel, testPixel)
@@ -816,7 +816,7 @@ Public Class frmSettings
         m_CallDetail = Trim(arrCDR(e.Index).Details)
 
         Dim imgItem As New Bitmap(1, 1)
-        Dim picSeperatorLine As New Bitmap(sAppPath + "\Images\list_separator_line.png")
+        Dim picSeperatorLine As New Bitmap(sAppPath + "/Images/list_separator_line.png")
 
         Dim testPixel As Color = imgItem.GetPixel(0, 0)
         ip.SetColorKey(testPixel, testPixel)
