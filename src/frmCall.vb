@@ -182,9 +182,9 @@ Public Class frmCall
                 gCallDuration = DateDiff(DateInterval.Second, gCallConnectTime, Date.Now)
                 dDate = TimeSerial(-12, 0, gCallDuration)
                 If gCallDuration < 3600 Then
-                    lblCallTimer.Text = dDate.ToString("mm:ss")
+                    lblIncomingCallTimer.Text = dDate.ToString("mm:ss")
                 Else
-                    lblCallTimer.Text = dDate.ToString("hh:mm:ss")
+                    lblIncomingCallTimer.Text = dDate.ToString("hh:mm:ss")
                 End If
             End If
         ElseIf gCallDuration = 3 Then
