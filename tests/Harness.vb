@@ -1,0 +1,125 @@
+Imports System.Reflection
+Imports Microsoft.WindowsMobile.PocketOutlook
+Imports OpenNETCF.Windows.Forms
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program's forms on one UI thread with its own message loop, as the program does, so
+''' that the SIP stand-in's events reach them through Invoke; starts the web API stand-in and the
+''' program's own start-up on a fresh database once for all tests.
+''' </summary>
+Public Module Ui
+    Public Const ApiPort As Integer = 18089
+    Public Const SipPort As Integer = 15062
+    Public ReadOnly AppDir As String = Path.GetDirectoryName(GetType(frmHome).Assembly.Location)
+    Public Server As WebApi.ApiServer
+    Private m_Marshal As Control
+    Private ReadOnly m_Lock As New Object
+
+    Public Sub Start()
+        SyncLock m_Lock
+            If m_Marshal IsNot Nothing Then Return
+            Environment.SetEnvironmentVariable("SIPSTUB_PORT", SipPort.ToString)
+            Server = New WebApi.ApiServer(ApiPort, "1.0.0.0", "1.0.8.8")
+            Server.Start()
+            File.Delete(Path.Combine(AppDir, "GalnoRo.sdf"))
+            OutlookSession.StorePath = Path.Combine(AppDir, "contacts.txt")
+            File.Delete(OutlookSession.StorePath)
+            Dim ready As New ManualResetEvent(False)
+            Dim t As New Thread(Sub()
+                                    Dim marshal As New Control
+                                    marshal.CreateControl()
+                                    m_Marshal = marshal
+                                    ready.Set()
+                                    Application.Run()
+                                End Sub)
+            t.IsBackground = True
+            t.SetApartmentState(ApartmentState.STA)
+            t.Start()
+            ready.WaitOne()
+            Run(Sub()
+                    StartUp()
+                    SetServer("http://127.0.0.1:" & ApiPort)
+                End Sub)
+        End SyncLock
+    End Sub
+
+    Public Sub Run(ByVal action As Action)
+        m_Marshal.Invoke(action)
+    End Sub
+
+    Public Function Run(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(m_Marshal.Invoke(f), T)
+    End Function
+
+    ''' <summary>Starts an action that may open a modal box, without waiting for it.</summary>
+    Public Sub Post(ByVal action As Action)
+        m_Marshal.BeginInvoke(action)
+    End Sub
+
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal milliseconds As Integer = 8000) As Boolean
+        Dim deadline As Date = Now.AddMilliseconds(milliseconds)
+        Do
+            If Run(condition) Then Return True
+            Thread.Sleep(50)
+        Loop While Now < deadline
+        Return False
+    End Function
+
+    ''' <summary>Waits for a message box, answers it and returns its text ("" when none came).</summary>
+    Public Function Answer(Optional ByVal result As DialogResult = DialogResult.OK) As String
+        Dim box As Form = Nothing
+        If Not WaitFor(Function()
+                           box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
+                           Return box IsNot Nothing
+                       End Function) Then Return ""
+        Return Run(Function()
+                       Dim text As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box))
+                       box.DialogResult = result
+                       Return text
+                   End Function)
+    End Function
+
+    Private Sub Raise(ByVal target As Object, ByVal method As String, ByVal args As EventArgs)
+        target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
+    End Sub
+
+    ''' <summary>Taps a control; with wait False the tap may open a modal box.</summary>
+    Public Sub Click(ByVal c As Control, Optional ByVal wait As Boolean = True)
+        Dim tap As Action = Sub() Raise(c, "OnClick", EventArgs.Empty)
+        If wait Then Run(tap) Else Post(tap)
+    End Sub
+
+    ''' <summary>Taps a row of an owner-drawn list, as a finger does: select, then mouse up.</summary>
+    Public Sub Tap(ByVal list As ListBox2, ByVal index As Integer, Optional ByVal wait As Boolean = True)
+        Dim tap As Action = Sub()
+                                list.SelectedIndex = index
+                                Raise(list, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                            End Sub
+        If wait Then Run(tap) Else Post(tap)
+    End Sub
+
+    Public Sub Tick(ByVal timer As Windows.Forms.Timer)
+        Run(Sub() Raise(timer, "OnTick", EventArgs.Empty))
+    End Sub
+
+    ''' <summary>Signs in through the sign-in form as alice, once, and waits for registration.</summary>
+    Public Sub SignIn()
+        Start()
+        If Run(Function() IsUserRegistered AndAlso _fHome IsNot Nothing) Then Return
+        Run(Sub()
+                If _fLogin Is Nothing Then _fLogin = New frmLogin
+                _fLogin.Show()
+                _fLogin.txtLoginId.Text = "alice"
+                _fLogin.txtPassword.Text = "secret"
+            End Sub)
+        Click(Run(Function() _fLogin.Panel2.Controls("gfButtonLogin")))
+        Assert.True(WaitFor(Function() IsUserRegistered))
+    End Sub
+
+    ''' <summary>Runs a query on the program's database.</summary>
+    Public Function Rows(ByVal sql As String) As DataRowCollection
+        Return Run(Function() QueryTable(sql).Rows)
+    End Function
+End Module
