@@ -34,7 +34,7 @@ Public Class frmUpdate
     Public Const WS_BORDER As Integer = &H800000
     Public Const WS_CAPTION As Integer = &HC00000
 
-    Public Class SHELLEXECUTEEX
+    <StructLayout(LayoutKind.Sequential)> Public Class SHELLEXECUTEEX
         Public cbSize As UInt32
         Public fMask As UInt32
         Public hwnd As IntPtr
