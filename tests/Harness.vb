@@ -7,7 +7,7 @@ Imports OpenNETCF.Windows.Forms
 ''' <summary>
 ''' Runs the program's forms on one UI thread with its own message loop, as the program does, so
 ''' that the SIP stand-in's events reach them through Invoke; starts the web API stand-in and the
-''' program's own start-up on a fresh database once for all tests.
+''' program's own start-up on a fresh database.
 ''' </summary>
 Public Module Ui
     Public Const ApiPort As Integer = 18089
@@ -15,30 +15,43 @@ Public Module Ui
     Public ReadOnly AppDir As String = Path.GetDirectoryName(GetType(frmHome).Assembly.Location)
     Public Server As WebApi.ApiServer
     Private m_Marshal As Control
+    Private m_UiThread As Thread
     Private ReadOnly m_Lock As New Object
 
+    ''' <summary>
+    ''' Starts everything once; after the program ended its loop (Quit, install), starts the UI
+    ''' thread and the program's start-up again with no forms.
+    ''' </summary>
     Public Sub Start()
         SyncLock m_Lock
-            If m_Marshal IsNot Nothing Then Return
-            Environment.SetEnvironmentVariable("SIPSTUB_PORT", SipPort.ToString)
-            Server = New WebApi.ApiServer(ApiPort, "1.0.0.0", "1.0.8.8")
-            Server.Start()
-            File.Delete(Path.Combine(AppDir, "GalnoRo.sdf"))
-            OutlookSession.StorePath = Path.Combine(AppDir, "contacts.txt")
-            File.Delete(OutlookSession.StorePath)
+            If m_UiThread IsNot Nothing AndAlso m_UiThread.IsAlive Then Return
+            If Server Is Nothing Then
+                Environment.SetEnvironmentVariable("SIPSTUB_PORT", SipPort.ToString)
+                Environment.SetEnvironmentVariable("PATH", AppDir & ":" & Environment.GetEnvironmentVariable("PATH"))
+                Server = New WebApi.ApiServer(ApiPort, "1.0.0.0", "1.0.8.8")
+                Server.Start()
+                File.Delete(Path.Combine(AppDir, "GalnoRo.sdf"))
+                OutlookSession.StorePath = Path.Combine(AppDir, "contacts.txt")
+                File.Delete(OutlookSession.StorePath)
+            End If
             Dim ready As New ManualResetEvent(False)
-            Dim t As New Thread(Sub()
-                                    Dim marshal As New Control
-                                    marshal.CreateControl()
-                                    m_Marshal = marshal
-                                    ready.Set()
-                                    Application.Run()
-                                End Sub)
-            t.IsBackground = True
-            t.SetApartmentState(ApartmentState.STA)
-            t.Start()
+            m_UiThread = New Thread(Sub()
+                                        Dim marshal As New Control
+                                        marshal.CreateControl()
+                                        m_Marshal = marshal
+                                        ready.Set()
+                                        Application.Run()
+                                    End Sub)
+            m_UiThread.IsBackground = True
+            m_UiThread.SetApartmentState(ApartmentState.STA)
+            m_UiThread.Start()
             ready.WaitOne()
             Run(Sub()
+                    _fHome = Nothing
+                    _fCall = Nothing
+                    _fContacts = Nothing
+                    _fServices = Nothing
+                    _fSettings = Nothing
                     StartUp()
                     SetServer("http://127.0.0.1:" & ApiPort)
                 End Sub)
@@ -53,7 +66,7 @@ Public Module Ui
         Return CType(m_Marshal.Invoke(f), T)
     End Function
 
-    ''' <summary>Starts an action that may open a modal box, without waiting for it.</summary>
+    ''' <summary>Starts an action that may open a modal form, without waiting for it.</summary>
     Public Sub Post(ByVal action As Action)
         m_Marshal.BeginInvoke(action)
     End Sub
@@ -65,6 +78,11 @@ Public Module Ui
             Thread.Sleep(50)
         Loop While Now < deadline
         Return False
+    End Function
+
+    ''' <summary>Waits until the program has ended its message loop.</summary>
+    Public Function Ended() As Boolean
+        Return m_UiThread.Join(10000)
     End Function
 
     ''' <summary>Waits for a message box, answers it and returns its text ("" when none came).</summary>
@@ -85,7 +103,7 @@ Public Module Ui
         target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
     End Sub
 
-    ''' <summary>Taps a control; with wait False the tap may open a modal box.</summary>
+    ''' <summary>Taps a control; with wait False the tap may open a modal form.</summary>
     Public Sub Click(ByVal c As Control, Optional ByVal wait As Boolean = True)
         Dim tap As Action = Sub() Raise(c, "OnClick", EventArgs.Empty)
         If wait Then Run(tap) Else Post(tap)
@@ -100,16 +118,22 @@ Public Module Ui
         If wait Then Run(tap) Else Post(tap)
     End Sub
 
-    Public Sub Tick(ByVal timer As Windows.Forms.Timer)
-        Run(Sub() Raise(timer, "OnTick", EventArgs.Empty))
+    Public Sub Tick(ByVal timer As Windows.Forms.Timer, Optional ByVal wait As Boolean = True)
+        Dim fire As Action = Sub() Raise(timer, "OnTick", EventArgs.Empty)
+        If wait Then Run(fire) Else Post(fire)
     End Sub
 
-    ''' <summary>Signs in through the sign-in form as alice, once, and waits for registration.</summary>
+    ''' <summary>Closes a form as its close button does; with wait False it may ask first.</summary>
+    Public Sub CloseForm(ByVal f As Form, Optional ByVal wait As Boolean = True)
+        If wait Then Run(Sub() f.Close()) Else Post(Sub() f.Close())
+    End Sub
+
+    ''' <summary>Signs in through the sign-in form as alice, unless signed in, and waits for registration.</summary>
     Public Sub SignIn()
         Start()
         If Run(Function() IsUserRegistered AndAlso _fHome IsNot Nothing) Then Return
         Run(Sub()
-                If _fLogin Is Nothing Then _fLogin = New frmLogin
+                _fLogin = New frmLogin
                 _fLogin.Show()
                 _fLogin.txtLoginId.Text = "alice"
                 _fLogin.txtPassword.Text = "secret"
@@ -121,5 +145,22 @@ Public Module Ui
     ''' <summary>Runs a query on the program's database.</summary>
     Public Function Rows(ByVal sql As String) As DataRowCollection
         Return Run(Function() QueryTable(sql).Rows)
+    End Function
+
+    ''' <summary>What the stand-ins printed while an action ran (they report on the console).</summary>
+    Public Function Printed(ByVal action As Action, Optional ByVal waitFor As String = "") As String
+        Dim original As TextWriter = Console.Out
+        Dim writer As New StringWriter
+        Console.SetOut(TextWriter.Synchronized(writer))
+        Try
+            action()
+            Dim deadline As Date = Now.AddSeconds(8)
+            Do While waitFor <> "" AndAlso Not writer.ToString.Contains(waitFor) AndAlso Now < deadline
+                Thread.Sleep(50)
+            Loop
+        Finally
+            Console.SetOut(original)
+        End Try
+        Return writer.ToString
     End Function
 End Module
