@@ -34,7 +34,7 @@ CREATE TABLE U_Settings (
 CREATE TABLE U_MetaData (
     Id INTEGER PRIMARY KEY,
     Type NVARCHAR(10) NOT NULL,
-    Text NVARCHAR(50) NOT NULL,
+    Text NVARCHAR(50) NOT NULL COLLATE NOCASE,
     Value NVARCHAR(50) NOT NULL
 );
 INSERT INTO U_Settings (AudioProtocol, CallbackType, CallIntercept, RouteSelection, CallHistorySize) VALUES ('Auto', 'Internet', 'Use GalnoRo', 'Best quality', 10);
