@@ -38,6 +38,7 @@ Public Module Ui
             m_UiThread = New Thread(Sub()
                                         Dim marshal As New Control
                                         marshal.CreateControl()
+                                        If m_Marshal IsNot Nothing Then TakeOverFromFirstThread(marshal)
                                         m_Marshal = marshal
                                         ready.Set()
                                         Application.Run()
@@ -56,6 +57,21 @@ Public Module Ui
                     SetServer("http://127.0.0.1:" & ApiPort)
                 End Sub)
         End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' Mono keeps its quit window and its synchronization context's control on the first UI
+    ''' thread; a restarted program's thread takes them over, or its quit (ShutDown) and its web
+    ''' requests' completions would go to the ended thread.
+    ''' </summary>
+    Private Sub TakeOverFromFirstThread(ByVal marshal As Control)
+        Dim flags As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim x11 As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim hwnd As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.Hwnd")
+        Dim foster As Object = hwnd.GetMethod("ObjectFromHandle", flags).Invoke(Nothing, {x11.GetField("FosterParent", flags).GetValue(Nothing)})
+        Dim queue As Object = x11.GetMethod("ThreadQueue", flags).Invoke(x11.GetMethod("GetInstance", flags).Invoke(Nothing, Nothing), {Thread.CurrentThread})
+        hwnd.GetProperty("Queue", flags).SetValue(foster, queue)
+        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", flags).SetValue(Nothing, marshal)
     End Sub
 
     Public Sub Run(ByVal action As Action)
@@ -121,6 +137,11 @@ Public Module Ui
     Public Sub Tick(ByVal timer As Windows.Forms.Timer, Optional ByVal wait As Boolean = True)
         Dim fire As Action = Sub() Raise(timer, "OnTick", EventArgs.Empty)
         If wait Then Run(fire) Else Post(fire)
+    End Sub
+
+    ''' <summary>Activates a form as the window manager does when it comes to the front.</summary>
+    Public Sub Activate(ByVal f As Form)
+        Run(Sub() Raise(f, "OnActivated", EventArgs.Empty))
     End Sub
 
     ''' <summary>Closes a form as its close button does; with wait False it may ask first.</summary>
