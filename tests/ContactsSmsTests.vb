@@ -95,6 +95,7 @@ Public Class ContactsSmsTests
         Assert.Equal("5550112", Run(Function() CType(_fSMS.pnlRecipients.Controls("lblContact0").Tag, Struct_RecipientDetails).sNumber))
         CloseForm(Run(Function() _fSMS))
 
+        Run(Sub() gCallIntercept = "Use " & BrandName)
         Assert.Contains("[sip] calling 5550111", Printed(Sub() Tap(options, 0), "[sip] calling 5550111"))
         Assert.Equal("Kestrel One", Run(Function() _fCall.lblCalledParty.Text))
         Assert.False(Run(Function() _fContacts.Visible))
@@ -240,6 +241,7 @@ Public Class ContactsSmsTests
     Public Sub CallAndTextScreensNameAContactsNumber()
         SignIn()
         AddContact("Dunlin Five", "5550511", work:="5550513")
+        Run(Sub() gCallIntercept = "Use " & BrandName)
         Printed(Sub() HomeOption("5550513", 0), "[sip] calling 5550513")
         Assert.True(WaitFor(Function() _fCall IsNot Nothing AndAlso _fCall.lblCalledParty.Text = "Dunlin Five"))
         HangUp()

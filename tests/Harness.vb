@@ -16,6 +16,7 @@ Public Module Ui
     Public Server As WebApi.ApiServer
     Private m_Marshal As Control
     Private m_UiThread As Thread
+    Private m_Pending As Integer = 0
     Private ReadOnly m_Lock As New Object
 
     ''' <summary>
@@ -43,6 +44,7 @@ Public Module Ui
                                         ready.Set()
                                         Application.Run()
                                     End Sub)
+            m_Pending = 0
             m_UiThread.IsBackground = True
             m_UiThread.SetApartmentState(ApartmentState.STA)
             m_UiThread.Start()
@@ -84,7 +86,14 @@ Public Module Ui
 
     ''' <summary>Starts an action that may open a modal form, without waiting for it.</summary>
     Public Sub Post(ByVal action As Action)
-        m_Marshal.BeginInvoke(action)
+        Interlocked.Increment(m_Pending)
+        m_Marshal.BeginInvoke(Sub()
+                                  Try
+                                      action()
+                                  Finally
+                                      Interlocked.Decrement(m_Pending)
+                                  End Try
+                              End Sub)
     End Sub
 
     Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal milliseconds As Integer = 8000) As Boolean
@@ -101,18 +110,25 @@ Public Module Ui
         Return m_UiThread.Join(10000)
     End Function
 
-    ''' <summary>Waits for a message box, answers it and returns its text ("" when none came).</summary>
+    ''' <summary>
+    ''' Waits for a message box, answers it and returns its text ("" when none came); then waits
+    ''' until the tap that opened it has finished or opened another modal form.
+    ''' </summary>
     Public Function Answer(Optional ByVal result As DialogResult = DialogResult.OK) As String
         Dim box As Form = Nothing
         If Not WaitFor(Function()
                            box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
                            Return box IsNot Nothing
                        End Function) Then Return ""
-        Return Run(Function()
-                       Dim text As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box))
-                       box.DialogResult = result
-                       Return text
-                   End Function)
+        Dim text As String = Run(Function()
+                                     box.DialogResult = result
+                                     Return CStr(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box))
+                                 End Function)
+        Dim deadline As Date = Now.AddSeconds(3)
+        Do While m_Pending > 0 AndAlso Now < deadline AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(f) f IsNot box AndAlso f.Modal AndAlso f.Visible)
+            Thread.Sleep(50)
+        Loop
+        Return text
     End Function
 
     Private Sub Raise(ByVal target As Object, ByVal method As String, ByVal args As EventArgs)

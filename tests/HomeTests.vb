@@ -119,10 +119,10 @@ Public Class HomeTests
         SignIn()
         CloseForm(Run(Function() _fHome), False)
         Assert.Contains("Are you sure?", Answer(DialogResult.No))
-        Assert.True(Run(Function() _fHome.Visible))
+        Assert.True(Run(Function() _fHome.Visible), "kept")
         CloseForm(Run(Function() _fHome), False)
         Answer(DialogResult.Yes)
-        Assert.True(Ended())
+        Assert.True(Ended(), "ended")
         Assert.False(IsUserRegistered)
     End Sub
 
