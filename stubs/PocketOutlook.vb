@@ -12,7 +12,6 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
 
     ''' <summary>The way into the contact store.</summary>
     Public Class OutlookSession
-        Implements IDisposable
 
         Private Shared _storePath As String
 
@@ -32,15 +31,10 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
         End Property
 
         Public ReadOnly Property Contacts() As New ContactFolder()
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     ''' <summary>The contacts folder; each read of Items loads the store afresh.</summary>
     Public Class ContactFolder
-        Public ReadOnly Property Name() As String = "Contacts"
-
         Public ReadOnly Property Items() As ContactCollection
             Get
                 Return New ContactCollection(ContactStore.Load())
@@ -69,10 +63,8 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
         End Sub
     End Class
 
-    ''' <summary>One contact; Update saves it to the store.</summary>
+    ''' <summary>One contact.</summary>
     Public Class Contact
-        Friend StoreLine As Integer = -1
-
         Public Property FileAs() As String = ""
         Public Property FirstName() As String = ""
         Public Property LastName() As String = ""
@@ -86,10 +78,6 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
         Public Property CarTelephoneNumber() As String = ""
         Public Property AssistantTelephoneNumber() As String = ""
         Public Property RadioTelephoneNumber() As String = ""
-
-        Public Sub Update()
-            ContactStore.Save(Me)
-        End Sub
 
         Public Overrides Function ToString() As String
             Return FileAs
@@ -114,7 +102,7 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
             For n As Integer = 0 To lines.Count - 1
                 If lines(n).Trim() = "" Then Continue For
                 Dim values() As String = lines(n).Split(ControlChars.Tab)
-                Dim c As New Contact With {.StoreLine = n}
+                Dim c As New Contact
                 For f As Integer = 0 To Math.Min(values.Length, Fields.Length) - 1
                     GetType(Contact).GetProperty(Fields(f)).SetValue(c, values(f), Nothing)
                 Next
@@ -130,14 +118,7 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
                 Dim value As String = CStr(GetType(Contact).GetProperty(f).GetValue(c, Nothing)) & ""
                 values.Add(value.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ").Replace(vbTab, " "))
             Next
-            Dim lines As List(Of String) = ReadLines()
-            If c.StoreLine >= 0 AndAlso c.StoreLine < lines.Count Then
-                lines(c.StoreLine) = String.Join(vbTab, values)
-            Else
-                c.StoreLine = lines.Count
-                lines.Add(String.Join(vbTab, values))
-            End If
-            File.WriteAllLines(OutlookSession.StorePath, lines, Utf8)
+            File.AppendAllText(OutlookSession.StorePath, String.Join(vbTab, values) & vbLf, Utf8)
         End Sub
     End Class
 

@@ -10,38 +10,16 @@ Namespace System.Data.SqlServerCe
 
     ''' <summary>A connection to the database file named by "Data Source=...".</summary>
     Public Class SqlCeConnection
-        Implements IDisposable
-
-        Private _connectionString As String = ""
         Friend ReadOnly Inner As New SqliteConnection()
 
-        Public Sub New()
-        End Sub
-
+        ''' <summary>Only the Data Source of the SQL Server Compact style string is handed on.</summary>
         Public Sub New(ByVal connectionString As String)
-            Me.ConnectionString = connectionString
+            Dim builder As New DbConnectionStringBuilder()
+            builder.ConnectionString = connectionString
+            Dim source As Object = Nothing
+            If Not builder.TryGetValue("Data Source", source) Then source = ""
+            Inner.ConnectionString = "Data Source=" & CStr(source).Replace("\", "/") & ";Version=3"
         End Sub
-
-        ''' <summary>The SQL Server Compact style string; only its Data Source is handed on.</summary>
-        Public Property ConnectionString() As String
-            Get
-                Return _connectionString
-            End Get
-            Set(ByVal value As String)
-                _connectionString = If(value, "")
-                Dim builder As New DbConnectionStringBuilder()
-                builder.ConnectionString = _connectionString
-                Dim source As Object = Nothing
-                If Not builder.TryGetValue("Data Source", source) Then source = ""
-                Inner.ConnectionString = "Data Source=" & CStr(source).Replace("\", "/") & ";Version=3"
-            End Set
-        End Property
-
-        Public ReadOnly Property State() As ConnectionState
-            Get
-                Return Inner.State
-            End Get
-        End Property
 
         Public Sub Open()
             Inner.Open()
@@ -50,10 +28,6 @@ Namespace System.Data.SqlServerCe
         Public Sub Close()
             Inner.Close()
         End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Inner.Dispose()
-        End Sub
     End Class
 
     ''' <summary>A command whose text is translated from SQL Server to SQLite when it runs.</summary>
@@ -61,13 +35,6 @@ Namespace System.Data.SqlServerCe
         Implements IDisposable
 
         Friend ReadOnly Inner As New SqliteCommand()
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal commandText As String)
-            Me.CommandText = commandText
-        End Sub
 
         Public Sub New(ByVal commandText As String, ByVal connection As SqlCeConnection)
             Me.CommandText = commandText
@@ -95,21 +62,6 @@ Namespace System.Data.SqlServerCe
         Public Function ExecuteNonQuery() As Integer
             Prepare()
             Return Inner.ExecuteNonQuery()
-        End Function
-
-        Public Function ExecuteScalar() As Object
-            Prepare()
-            Return Inner.ExecuteScalar()
-        End Function
-
-        Public Function ExecuteReader() As DbDataReader
-            Prepare()
-            Return Inner.ExecuteReader()
-        End Function
-
-        Public Function ExecuteReader(ByVal behavior As CommandBehavior) As DbDataReader
-            Prepare()
-            Return Inner.ExecuteReader(behavior)
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -187,12 +139,7 @@ Namespace System.Data.SqlServerCe
 
     ''' <summary>Fills DataSets from a SqlCeCommand.</summary>
     Public Class SqlCeDataAdapter
-        Implements IDisposable
-
-        Public Property SelectCommand() As SqlCeCommand
-
-        Public Sub New()
-        End Sub
+        Private ReadOnly SelectCommand As SqlCeCommand
 
         Public Sub New(ByVal selectCommand As SqlCeCommand)
             Me.SelectCommand = selectCommand
@@ -202,18 +149,6 @@ Namespace System.Data.SqlServerCe
             SelectCommand.Prepare()
             Return New SqliteDataAdapter(SelectCommand.Inner).Fill(dataSet, srcTable)
         End Function
-
-        Public Function Fill(ByVal dataSet As DataSet) As Integer
-            Return Fill(dataSet, "Table")
-        End Function
-
-        Public Function Fill(ByVal dataTable As DataTable) As Integer
-            SelectCommand.Prepare()
-            Return New SqliteDataAdapter(SelectCommand.Inner).Fill(dataTable)
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
 End Namespace
