@@ -9,7 +9,7 @@ cd "$(dirname "$0")"
 port=${WEBAPI_PORT:-8089}
 out=src/bin/Release/net48
 for p in src/GalnoRo.vbproj stubs/WebApi/WebApi.vbproj stubs/Browser/IExplore.vbproj; do
-    dotnet build "$p" -c Release -v q -nologo | grep -E "error|Warn|Error" | grep -v " 0 " || true
+    dotnet build "$p" -c Release -v q -nologo -clp:ErrorsOnly
 done
 sed -i "s#key=\"ServerBase\" value=\"[^\"]*\"#key=\"ServerBase\" value=\"http://127.0.0.1:$port\"#" "$out/GalnoRo.exe.config"
 export MONO_IOMAP=all FONTCONFIG_FILE="$PWD/fonts.conf" PATH="$PWD/stubs/Browser/bin/Release/net48:$PATH"

@@ -63,7 +63,7 @@ Namespace Sipek.Sip
                             Select Case parts(0).ToUpperInvariant()
                                 Case "RING"
                                     If m_CallId = 0 AndAlso parts.Length > 1 Then
-                                        m_CallId = 1 + m_CallId
+                                        m_CallId = 1
                                         m_Number = parts(1)
                                         m_Connected = False
                                         Console.WriteLine("[sip] incoming call from " & m_Number)
