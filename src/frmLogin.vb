@@ -267,7 +267,7 @@ Handles Label1.ParentChanged
     Private Sub NewUser_Click(ByVal sender As Object, ByVal e As EventArgs)
         'Register as a new user
         Dim url As String = "https://www.dialer-portal.example/unified/wap/register.php"
-        Process.Start(url, "")
+        Process.Start("IExplore.exe", url)
 
 
     End Sub

@@ -736,11 +736,11 @@ Public Class frmSettings
                     'Go to My m-Dialer
                     Dim sUrl As String
                     sUrl = "http://m.dialer.example/members.php?id=" + gUserName
-                    Process.Start(sUrl, "")
+                    Process.Start("IExplore.exe", sUrl)
                 Case 8
                     'Go to Help
                     Dim sUrl As String = "http://m.dialer.example/help.php"
-                    Process.Start(sUrl, "")
+                    Process.Start("IExplore.exe", sUrl)
                 Case 9
                     About_Click()
                 Case Else

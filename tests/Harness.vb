@@ -28,7 +28,7 @@ Public Module Ui
             If m_UiThread IsNot Nothing AndAlso m_UiThread.IsAlive Then Return
             If Server Is Nothing Then
                 Environment.SetEnvironmentVariable("SIPSTUB_PORT", SipPort.ToString)
-                Environment.SetEnvironmentVariable("PATH", AppDir & ":" & Environment.GetEnvironmentVariable("PATH"))
+                Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.Combine(AppDir, "../../../../stubs/Browser")) & ":" & Environment.GetEnvironmentVariable("PATH"))
                 Server = New WebApi.ApiServer(ApiPort, "1.0.0.0", "1.0.8.8")
                 Server.Start()
                 File.Delete(Path.Combine(AppDir, "GalnoRo.sdf"))
@@ -182,6 +182,22 @@ Public Module Ui
     ''' <summary>Runs a query on the program's database.</summary>
     Public Function Rows(ByVal sql As String) As DataRowCollection
         Return Run(Function() QueryTable(sql).Rows)
+    End Function
+
+    ''' <summary>
+    ''' The address the browser stand-in was opened at while an action ran ("" when none came),
+    ''' reached as the start reaches it: its start script on PATH, from a folder that does not hold it.
+    ''' </summary>
+    Public Function Browsed(ByVal action As Action) As String
+        Dim log As String = Path.Combine(AppDir, "browser.log")
+        File.Delete(log)
+        Environment.SetEnvironmentVariable("BROWSER_LOG", log)
+        action()
+        Dim deadline As Date = Now.AddSeconds(10)
+        Do Until (File.Exists(log) AndAlso File.ReadAllText(log).EndsWith(Environment.NewLine)) OrElse Now > deadline
+            Thread.Sleep(100)
+        Loop
+        Return If(File.Exists(log), File.ReadAllText(log).Trim(), "")
     End Function
 
     ''' <summary>What the stand-ins printed while an action ran (they report on the console).</summary>

@@ -80,9 +80,6 @@ Public Class HomeTests
     <Fact>
     Public Sub TheBannerShowsCentredAndItsClickOpensTheBrowser()
         SignIn()
-        Dim log As String = Path.Combine(AppDir, "browser.log")
-        File.Delete(log)
-        Environment.SetEnvironmentVariable("BROWSER_LOG", log)
         Run(Sub() Assert.True(gAdInfo > 0))
         Tick(Run(Function() _fHome.AdInfoTimer))
         Run(Sub()
@@ -92,12 +89,7 @@ Public Class HomeTests
                 Assert.True(_fHome.picServices.Enabled)
                 Assert.False(_fHome.AdInfoTimer.Enabled)
             End Sub)
-        Click(Run(Function() _fHome.picadver))
-        Dim deadline As Date = Now.AddSeconds(10)
-        Do Until File.Exists(log) OrElse Now > deadline
-            Thread.Sleep(100)
-        Loop
-        Assert.Equal(Run(Function() InitialBanner.ImageClick), File.ReadAllText(log).Trim())
+        Assert.Equal(Run(Function() InitialBanner.ImageClick), Browsed(Sub() Click(Run(Function() _fHome.picadver))))
     End Sub
 
     <Fact>

@@ -267,6 +267,17 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub SignUpMyAccountAndHelpOpenTheirAddressesInTheBrowser()
+        Dim f As frmSettings = Settings()
+        Dim login As frmLogin = Run(Function() New frmLogin)
+        Assert.Equal("https://www.dialer-portal.example/unified/wap/register.php", Browsed(Sub() Click(login.Panel2.Controls("gfButtonNewUser"))))
+        Assert.Equal("http://m.dialer.example/members.php?id=alice", Browsed(Sub() Tap(f.ListBoxOptions, 7)))
+        Assert.Equal("http://m.dialer.example/help.php", Browsed(Sub() Tap(f.ListBoxOptions, 8)))
+        Run(Sub() login.Dispose())
+        CloseForm(f)
+    End Sub
+
+    <Fact>
     Public Sub BackGoesFromAPageToTheListAndFromTheListAway()
         Dim f As frmSettings = Settings()
         Tap(f.ListBoxOptions, 9)
