@@ -139,7 +139,6 @@ Public Class frmContacts
 
         End If
         lblLoading.Visible = False
-        ListBoxContacts.Visible = True
         LogDebug("InitializeListBox() END")
 
     End Sub

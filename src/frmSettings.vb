@@ -487,6 +487,7 @@ Public Class frmSettings
             lblCallDetail.Text = ""
             ProcessCallData(sResponse)
         End If
+        lblCallDetail.Visible = Not ListBoxCalls.Visible
 
         Cursor.Current = Cursors.Default
 

@@ -79,8 +79,10 @@ Public Class ContactsSmsTests
 
         Run(Sub() _fContacts.txtSearch.Text = "kesx")
         Assert.Equal("'No matching entries in Phonebook'", Run(Function() _fContacts.lblNoContact.Text))
+        Assert.True(Run(Function() _fContacts.lblNoContact.Visible AndAlso Not list.Visible))
         Run(Sub() _fContacts.txtSearch.Text = "kes")
         Assert.Equal({"Kestrel One", "Kestrel Two"}, Texts(list))
+        Assert.True(Run(Function() list.Visible AndAlso Not _fContacts.lblNoContact.Visible))
 
         Tap(list, 0)
         Assert.Equal("Contact", Run(Function() _fContacts.GetHeader()))

@@ -194,7 +194,10 @@ Public Class SettingsTests
                 Assert.Equal(0, f.ListBoxCalls.Items.Count)
             End Sub)
         WithDeadServer(Sub() Tap(f.ListBoxOptions, 3))
-        Assert.True(Run(Function() f.lblCallDetail.Text = "Server error. Try again." AndAlso Not f.ListBoxCalls.Visible))
+        Assert.True(Run(Function() f.lblCallDetail.Text = "Server error. Try again." AndAlso f.lblCallDetail.Visible AndAlso Not f.ListBoxCalls.Visible))
+        CloseForm(f)
+        Tap(f.ListBoxOptions, 3)
+        Assert.True(Run(Function() f.ListBoxCalls.Visible AndAlso Not f.lblCallDetail.Visible))
         CloseForm(f)
     End Sub
 
