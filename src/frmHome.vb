@@ -85,7 +85,7 @@ Public Class frmHome
         End If
     End Sub
 
-    Private Sub pnlLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pnlLogin.Click
+    Private Sub pnlLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pnlLogin.Click, lblLoginStatus.Click, lblUserName.Click
         If lblLoginStatus.Text <> "Online" Then
             If _fLogin Is Nothing Then
                 _fLogin = New frmLogin
@@ -543,12 +543,12 @@ Public Class frmHome
 
     End Sub
 
-    Private Sub pnlCallLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pnlCallLog.Click
+    Private Sub pnlCallLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pnlCallLog.Click, lblCallLog.Click, lblCallLogText.Click
         _fCallLog = New frmCallLog
         _fCallLog.Show()
     End Sub
 
-    Private Sub pnlVoicemail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pnlVoicemail.Click
+    Private Sub pnlVoicemail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pnlVoicemail.Click, lblSendSMS.Click
         Cursor.Current = Cursors.WaitCursor
         _fSMS = New frmSMS
         _fSMS.Show()
@@ -570,7 +570,7 @@ Public Class frmHome
         End If
     End Sub
 
-    Private Sub pnlCallForward_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pnlCallForward.Click
+    Private Sub pnlCallForward_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pnlCallForward.Click, lblCallForwardText.Click, lblCallForward.Click
         Cursor.Current = Cursors.WaitCursor
         ' The call-forward section is selected before the form is shown.
         If _fSettings Is Nothing Then _fSettings = New frmSettings

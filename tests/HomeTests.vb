@@ -93,6 +93,31 @@ Public Class HomeTests
     End Sub
 
     <Fact>
+    Public Sub ATapOnTheTextOfAHomeRowDoesWhatTheRowDoes()
+        SignIn()
+        Click(Run(Function() _fHome.lblCallForward))
+        Assert.True(Run(Function() _fSettings.Visible AndAlso _fSettings.pnlCallForward.Visible))
+        CloseForm(Run(Function() _fSettings))
+        CloseForm(Run(Function() _fSettings))
+        Click(Run(Function() _fHome.lblCallLogText))
+        Assert.True(Run(Function() _fCallLog.Visible))
+        CloseForm(Run(Function() _fCallLog))
+        Click(Run(Function() _fHome.lblSendSMS))
+        Assert.True(Run(Function() _fSMS.Visible))
+        CloseForm(Run(Function() _fSMS))
+        Run(Sub()
+                _fLogin.Hide()
+                _fHome.lblLoginStatus.Text = "No Connectivity"
+            End Sub)
+        Click(Run(Function() _fHome.lblUserName))
+        Run(Sub()
+                Assert.True(_fLogin.Visible)
+                _fLogin.Hide()
+                _fHome.lblLoginStatus.Text = "Online"
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MissedCallLabelIsEmptySingularOrPlural()
         SignIn()
         Dim label As Func(Of Integer, String) = Function(count) Run(Function()
