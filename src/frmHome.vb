@@ -81,6 +81,7 @@ Public Class frmHome
                 _fLogin.Show()
             Else
                 _fLogin.Show()
+                _fLogin.Activate()
             End If
         End If
     End Sub
@@ -92,6 +93,7 @@ Public Class frmHome
                 _fLogin.Show()
             Else
                 _fLogin.Show()
+                _fLogin.Activate()
             End If
         End If
     End Sub
@@ -398,6 +400,7 @@ Public Class frmHome
             _fSettings.Show()
         Else
             _fSettings.Show()
+            _fSettings.Activate()
         End If
     End Sub
 

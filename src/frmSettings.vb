@@ -732,7 +732,7 @@ Public Class frmSettings
                 Case 6
                     Me.Hide()
                     _fSoftwareUpdate = New frmUpdate()
-                    _fSoftwareUpdate.ShowDialog()
+                    _fSoftwareUpdate.ShowDialog(Me)
                 Case 7
                     'Go to My m-Dialer
                     Dim sUrl As String
