@@ -200,6 +200,7 @@ Public Class frmContacts
 
     Private Sub picHome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picHome.Click
         _fHome.Show()
+        _fHome.Activate()
     End Sub
 
     Private Sub picServices_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picServices.Click
@@ -209,6 +210,7 @@ Public Class frmContacts
             _fServices.Show()
         Else
             _fServices.Show()
+            _fServices.Activate()
         End If
     End Sub
 

@@ -391,6 +391,7 @@ Public Class frmHome
             _fContacts.ListBoxContacts.Visible = False
             _fContacts.tmrLoadContact.Enabled = True
             _fContacts.Show()
+            _fContacts.Activate()
         End If
     End Sub
 
@@ -570,6 +571,7 @@ Public Class frmHome
             _fServices.Show()
         Else
             _fServices.Show()
+            _fServices.Activate()
         End If
     End Sub
 

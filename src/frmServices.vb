@@ -109,6 +109,7 @@ Public Class frmServices
 
     Private Sub picHome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picHome.Click
         _fHome.Show()
+        _fHome.Activate()
     End Sub
 
     Private Sub picSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picSettings.Click
@@ -126,6 +127,7 @@ Public Class frmServices
             _fContacts.Show()
         Else
             _fContacts.Show()
+            _fContacts.Activate()
         End If
     End Sub
 
