@@ -117,6 +117,36 @@ Public Class HomeTests
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Only a window manager tells which form is in front (Form.ActiveForm), so the start's own
+    ''' runs on the test display while the tab icons move between Home, Contacts and Services.
+    ''' </summary>
+    <Fact>
+    Public Sub TabIconsBringTheirFormToTheFrontWhenItIsOpenBehind()
+        SignIn()
+        Dim manager As Process = Process.Start("matchbox-window-manager", "-use_titlebar no")
+        Try
+            Dim tapBrings As Action(Of Func(Of Control), Func(Of Form)) =
+                Sub(icon, target)
+                    Click(Run(icon))
+                    Assert.True(WaitFor(Function() Form.ActiveForm Is target()), Run(Function() target().Text))
+                End Sub
+            tapBrings(Function() _fHome.picBuddies, Function() _fContacts)
+            tapBrings(Function() _fContacts.picServices, Function() _fServices)
+            tapBrings(Function() _fServices.picHome, Function() _fHome)
+            tapBrings(Function() _fHome.picBuddies, Function() _fContacts)
+            tapBrings(Function() _fContacts.picHome, Function() _fHome)
+            tapBrings(Function() _fHome.picServices, Function() _fServices)
+            tapBrings(Function() _fServices.picBuddies, Function() _fContacts)
+            tapBrings(Function() _fContacts.picServices, Function() _fServices)
+        Finally
+            manager.Kill()
+            manager.WaitForExit()
+            CloseForm(Run(Function() _fServices))
+            CloseForm(Run(Function() _fContacts))
+        End Try
+    End Sub
+
     <Fact>
     Public Sub MissedCallLabelIsEmptySingularOrPlural()
         SignIn()
