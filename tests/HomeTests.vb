@@ -126,6 +126,7 @@ Public Class HomeTests
         SignIn()
         Dim manager As Process = Process.Start("matchbox-window-manager", "-use_titlebar no")
         Try
+            Assert.True(WaitFor(Function() Form.ActiveForm IsNot Nothing), "the window manager runs")
             Dim tapBrings As Action(Of Func(Of Control), Func(Of Form)) =
                 Sub(icon, target)
                     Click(Run(icon))
