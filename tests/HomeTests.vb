@@ -120,13 +120,23 @@ Public Class HomeTests
     ''' <summary>
     ''' Only a window manager tells which form is in front (Form.ActiveForm), so the start's own
     ''' runs on the test display while the tab icons move between Home, Contacts and Services.
+    ''' Forms left open by other tests are hidden first, so that Home alone is open, and Contacts
+    ''' and Services open anew: Mono reports no form as active once Close was called on it, even
+    ''' when its Closing handler cancelled (as theirs always do).
     ''' </summary>
     <Fact>
     Public Sub TabIconsBringTheirFormToTheFrontWhenItIsOpenBehind()
         SignIn()
+        Run(Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(open) open IsNot _fHome).ToArray()
+                    f.Hide()
+                Next
+                _fContacts = Nothing
+                _fServices = Nothing
+            End Sub)
         Dim manager As Process = Process.Start("matchbox-window-manager", "-use_titlebar no")
         Try
-            Assert.True(WaitFor(Function() Form.ActiveForm IsNot Nothing), "the window manager runs")
+            Assert.True(WaitFor(Function() Form.ActiveForm Is _fHome), "the window manager runs")
             Dim tapBrings As Action(Of Func(Of Control), Func(Of Form)) =
                 Sub(icon, target)
                     Click(Run(icon))
