@@ -407,11 +407,10 @@ SkipDraw:
 
             'Beging callback process
             PostData = ""
-            ' Values are appended as they are, so they must not contain &, = or other characters
-            ' that have a meaning in form encoding.
-            PostData = "destphno=" & _fHome.sNumberToCall
-            PostData = PostData & "&username=" & gUserName
-            PostData = PostData & "&passwd=" & gPassword
+            ' Values are percent-encoded, so &, =, + or % in them reach the server as typed.
+            PostData = "destphno=" & Uri.EscapeDataString(_fHome.sNumberToCall)
+            PostData = PostData & "&username=" & Uri.EscapeDataString(gUserName)
+            PostData = PostData & "&passwd=" & Uri.EscapeDataString(gPassword)
             PostData = PostData & "&brand=" & BrandNameAPI
             Select Case BuildFor
                 Case "LAB"

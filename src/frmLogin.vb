@@ -161,8 +161,8 @@ Public Class frmLogin
             Dim responseError As String
 
 
-            Dim requestString As String = "id=" & Trim(txtLoginId.Text)
-            requestString = requestString & "&pw=" & Trim(txtPassword.Text)
+            Dim requestString As String = "id=" & Uri.EscapeDataString(Trim(txtLoginId.Text))
+            requestString = requestString & "&pw=" & Uri.EscapeDataString(Trim(txtPassword.Text))
 
             Dim webRequestUrl As String
 

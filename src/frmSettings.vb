@@ -198,7 +198,7 @@ Public Class frmSettings
             sCallForward = gCallForward
             sData = "Call forward is 'OFF'"
         End If
-        CallFNumber = GetWebData(URLCallForwardRandom & "?talkname=" & gUserName)
+        CallFNumber = GetWebData(URLCallForwardRandom & "?talkname=" & Uri.EscapeDataString(gUserName))
         CallFNumber = Replace(CallFNumber, vbCr, "")
         CallFNumber = Replace(CallFNumber, vbLf, "")
 
@@ -207,7 +207,7 @@ Public Class frmSettings
             sTemp = gUserName & gPassword & arrString(1)
             sMd5 = getMd5Hash(sTemp)
 
-            sUrl = URLCallForward & "?talkname=" & gUserName & "&number=" & sCallForward & "&on=" & sOn & "&autosignin=" & sMd5 & "&to=3600"
+            sUrl = URLCallForward & "?talkname=" & Uri.EscapeDataString(gUserName) & "&number=" & Uri.EscapeDataString(sCallForward) & "&on=" & sOn & "&autosignin=" & sMd5 & "&to=3600"
 
             CallFResult = GetWebData(sUrl)
 
@@ -475,7 +475,7 @@ Public Class frmSettings
         pnlViewCallHistory.Visible = True
 
         Dim sUrl As String = ""
-        sUrl = URLCallHistory & "?account=" & gUserName & "&nocdr=" & gCallHistorySize
+        sUrl = URLCallHistory & "?account=" & Uri.EscapeDataString(gUserName) & "&nocdr=" & gCallHistorySize
         Me.Text = BrandName & " Call History"
         sResponse = GetWebData(sUrl)
 
@@ -556,9 +556,9 @@ Public Class frmSettings
             Exit Sub
         End If
 
-        sData = sData & "target_username=" & gUserName
-        sData = sData & "&source_account=" & Trim(txtRechargeCode.Text)
-        sData = sData & "&source_pin=" & Trim(txtRechargePin.Text)
+        sData = sData & "target_username=" & Uri.EscapeDataString(gUserName)
+        sData = sData & "&source_account=" & Uri.EscapeDataString(Trim(txtRechargeCode.Text))
+        sData = sData & "&source_pin=" & Uri.EscapeDataString(Trim(txtRechargePin.Text))
 
         sResponse = PostWebData(URLRecharge, sData)
 
@@ -621,10 +621,10 @@ Public Class frmSettings
             Exit Sub
         End Try
 
-        sData = sData & "target_username=" & Trim(txtAccountId.Text)
-        sData = sData & "&source_username=" & gUserName
-        sData = sData & "&source_password=" & gPassword
-        sData = sData & "&amount=" & Trim(txtFundAmount.Text)
+        sData = sData & "target_username=" & Uri.EscapeDataString(Trim(txtAccountId.Text))
+        sData = sData & "&source_username=" & Uri.EscapeDataString(gUserName)
+        sData = sData & "&source_password=" & Uri.EscapeDataString(gPassword)
+        sData = sData & "&amount=" & Uri.EscapeDataString(Trim(txtFundAmount.Text))
 
         sResponse = PostWebData(URLFundTransfer, sData)
         If (sResponse = "ERR=Exception") Then

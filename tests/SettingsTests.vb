@@ -116,10 +116,10 @@ Public Class SettingsTests
         Tap(f.ListBoxOptions, 2)
         Run(Sub()
                 f.chkCallForward.Checked = True
-                f.txtCallforward.Text = "15550100777"
+                f.txtCallforward.Text = "+15550100777"
             End Sub)
         Assert.Equal("Call forward is 'ON'", Press(f.gfbSaveCallForward))
-        Assert.True(WaitFor(Function() Not f.Visible AndAlso _fHome.lblCallForward.Text = "15550100777"))
+        Assert.True(WaitFor(Function() Not f.Visible AndAlso _fHome.lblCallForward.Text = "+15550100777"))
         Click(Run(Function() _fHome.picSettings))
         Tap(f.ListBoxOptions, 2)
         Run(Sub()
@@ -213,6 +213,24 @@ Public Class SettingsTests
         Assert.Equal("Fund transfer successfully.", Press(f.gfbFundTransfer))
         Assert.True(WaitFor(Function() Balance() = before - 1.5D))
         Assert.True(Run(Function() f.pnlSettingOptions.Visible AndAlso Not f.pnlFundTransfer.Visible))
+
+        ' From an account whose password holds characters that have a meaning in a form body.
+        Tap(f.ListBoxOptions, 4)
+        Run(Sub()
+                gUserName = "carol"
+                gPassword = "p&ss=1+2%"
+                f.txtAccountId.Text = "alice"
+                f.txtFundAmount.Text = "1"
+            End Sub)
+        Try
+            Assert.Equal("Fund transfer successfully.", Press(f.gfbFundTransfer))
+        Finally
+            Run(Sub()
+                    gUserName = "alice"
+                    gPassword = "secret"
+                End Sub)
+        End Try
+        Assert.True(WaitFor(Function() Balance() = before - 0.5D))
     End Sub
 
     <Fact>

@@ -25,6 +25,12 @@ Public Class SignInTests
         Assert.Equal("Invalid Login Id.", SignInWith(login, "al ice", "secret"))
         Assert.Equal("Invalid password.", SignInWith(login, "alice", ""))
         Assert.Equal("Wrong password.", SignInWith(login, "alice", "wrong"))
+        Assert.Equal("", SignInWith(login, "carol", "p&ss=1+2%"))
+        Run(Sub()
+                Assert.Equal("Online", _fHome.lblLoginStatus.Text)
+                _fHome.ConnectionTimer.Enabled = False
+                _fHome.Hide()
+            End Sub)
 
         Run(Sub() login.chkAutoLogin.Checked = True)
         Assert.Equal("", SignInWith(login, "alice", "secret"))

@@ -1,6 +1,6 @@
 ' Stand-in for the dialer service's web API (sign-in, account, billing and ad services): a small
 ' HTTP server on 127.0.0.1 that answers from what it is sent and the in-memory accounts it holds
-' (alice/secret, bob/hunter2). No canned answers; vouchers exist only when AddVoucher is called.
+' (alice/secret, bob/hunter2, carol/p&ss=1+2%). No canned answers; vouchers exist only when AddVoucher is called.
 Imports System.Collections.Generic
 Imports System.Drawing.Imaging
 Imports System.Globalization
@@ -45,6 +45,7 @@ Public Class ApiServer
         alice.Cdrs.Add(New String() {"15550100303", "2026-12-03 09:05 00:10:00 0.60"})
         _accounts("alice") = alice
         _accounts("bob") = New Account With {.Password = "hunter2", .Balance = 5D}
+        _accounts("carol") = New Account With {.Password = "p&ss=1+2%", .Balance = 10D, .Phone = "+15550100201"}
     End Sub
 
     Public Sub AddVoucher(ByVal code As String, ByVal pin As String, ByVal amount As Decimal)
