@@ -79,6 +79,11 @@ Public Class frmCall
         ' gives @.
         Number = Replace(_fHome.sNumberToCall, "@", "%2540")
         i = pjsipRegistrar.Instance.makeCallQuatanix(Number, gSIPSERVER, gRouteSelection, "")
+        ' The stack returns a negative call id when it cannot place the call.
+        If i < 0 Then
+            callinfo.statusCode = i
+            callinfo.statusText = "Call failed"
+        End If
         If callinfo.statusCode = 0 Then
             'to resize ad after call
             picadver.Width = AfterCallBanner.ImageWidth
@@ -418,13 +423,18 @@ SkipDraw:
                 Case "QC"
                     PostData = PostData & "&accessno=15550100102"
                 Case "LIVE"
-                    PostData = PostData & "&accessno=+6500000103"
+                    PostData = PostData & "&accessno=" & Uri.EscapeDataString("+6500000103")
             End Select
             ' Only an exception result triggers one more attempt; an error text in the body is not
-            ' retried, and the second result is not checked.
+            ' retried. A result other than "ERR=0|..." is shown and ends the call.
             results = PostCallbackWebData(URLCallbackInternet, PostData)
             If results = "ERR=Exception" Then
-                PostCallbackWebData(URLCallbackInternet, PostData)
+                results = PostCallbackWebData(URLCallbackInternet, PostData)
+            End If
+            If Not results.StartsWith("ERR=0|") Then
+                Dim parts() As String = Split(results, "ERRORTEXT=")
+                MessageBox.Show("Callback request failed." & vbCrLf & parts(UBound(parts)), gMessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                DestroyCall()
             End If
 
 

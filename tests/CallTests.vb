@@ -54,11 +54,21 @@ Public Class CallTests
 
     <Fact>
     Public Sub CallbackPostsTheRequestAndEndsOnEndCall()
-        CallFromHome("15550100302", "Use callback")
+        CallFromHome("+15550100302", "Use callback")
         Assert.True(WaitFor(Function() _fCall.gfbCallEnd.Visible))
         Dim history As String = Run(Function() GetWebData(URLCallHistory & "?account=alice&nocdr=1"))
-        Assert.Contains("15550100302|", history)
+        Assert.Contains("+15550100302|", history)
         EndTheCall()
+
+        Run(Sub() gPassword = "changed")
+        Try
+            CallFromHome("15550100302", "Use callback", False)
+            Assert.Equal("Callback request failed." & vbCrLf & "Wrong password.", Answer())
+            Assert.True(WaitFor(Function() _fCall.lblCallStatus.Text = "Call ended"))
+            Assert.True(WaitFor(Function() _fHome.Visible, 6000))
+        Finally
+            Run(Sub() gPassword = "secret")
+        End Try
     End Sub
 
     <Fact>
