@@ -331,7 +331,7 @@ Public Class frmCall
         Dim CallType As String = ""
         ' Drawing is clipped to the item so it cannot spill onto neighbours; the clip is reset on
         ' both paths at SkipDraw.
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
         If ListBoxCallType.SelectedIndex = e.Index Then
             e.DrawBackground(Color.FromArgb(128, 128, 128))
         Else
@@ -355,6 +355,9 @@ Public Class frmCall
         DrawLine(e)
 SkipDraw:
         e.Graphics.ResetClip()
+        img.Dispose()
+        outImage.Dispose()
+        imgattr.Dispose()
     End Sub
 
     Private Sub ListBoxCallType_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListBoxCallType.MouseUp

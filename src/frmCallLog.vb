@@ -174,7 +174,7 @@ Public Class frmCallLog
         yMargin = 3
 
         ' The clip keeps icons and text inside this row's bounds.
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
 
         If CallList.SelectedIndex = e.Index Then
             e.DrawBackground(Color.FromArgb(128, 128, 128))
@@ -234,6 +234,9 @@ Public Class frmCallLog
         End If
 
         e.Graphics.ResetClip()
+        img.Dispose()
+        separator.Dispose()
+        iAttribute.Dispose()
     End Sub
 
     ''' <summary>

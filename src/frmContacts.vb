@@ -237,7 +237,7 @@ Public Class frmContacts
         strName = ""
         ' Clipped to the item so drawing can't spill into neighbouring rows; the clip is reset at
         ' the end.
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
         If ListBoxContacts.SelectedIndex = e.Index Then
             e.DrawBackground(Color.FromArgb(128, 128, 128))
         Else
@@ -262,6 +262,9 @@ Public Class frmContacts
             DrawLine(e)
         End If
         e.Graphics.ResetClip()
+        imgNumber.Dispose()
+        imgSelect.Dispose()
+        imageAttr.Dispose()
 
     End Sub
 
@@ -397,7 +400,7 @@ Public Class frmContacts
         deltaX = 3
         deltaY = 3
         strNumber = ""
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
         If ListBoxContactCallOptions.SelectedIndex = e.Index Then
             e.DrawBackground(Color.FromArgb(128, 128, 128))
         Else
@@ -430,6 +433,9 @@ Public Class frmContacts
             DrawLine(e)
         End If
         e.Graphics.ResetClip()
+        imgNumber.Dispose()
+        imgSelect.Dispose()
+        imageAttr.Dispose()
 
     End Sub
 

@@ -422,7 +422,7 @@ Public Class frmHome
         TopMargin = 3
         sTitle = ""
 
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
 
         ' The selected row is drawn in grey. Other rows use the panel background colour so that
         ' they blend in.
@@ -468,6 +468,9 @@ Public Class frmHome
         End If
 
         e.Graphics.ResetClip()
+        itemBitMap.Dispose()
+        Bmp2.Dispose()
+        imageAttributes.Dispose()
 
     End Sub
 

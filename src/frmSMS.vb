@@ -753,7 +753,7 @@ Public Class frmSMS
         Dim sMesgFrom As String = ""
         Dim sMesgSent As String = ""
 
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
 
         If ListBoxMesg.SelectedIndex = e.Index Then
             e.DrawBackground(Color.FromArgb(128, 128, 128))
@@ -810,6 +810,9 @@ Public Class frmSMS
         End If
 
         e.Graphics.ResetClip()
+        bmpNi.Dispose()
+        bmpR.Dispose()
+        myImageAttr.Dispose()
     End Sub
 
     Private Sub ListBoxContacts_DrawItem(ByVal sender As Object, ByVal e As OpenNETCF.Windows.Forms.DrawItemEventArgs) Handles ListBoxContacts.DrawItem
@@ -819,7 +822,7 @@ Public Class frmSMS
         Dim TextOffSetY As Integer = 3
         Dim sMesgText As String = ""
 
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
 
         If ListBoxContacts.SelectedIndex = e.Index Then
             e.DrawBackground(Color.FromArgb(128, 128, 128))
@@ -847,6 +850,9 @@ Public Class frmSMS
 
 
         e.Graphics.ResetClip()
+        bmpCar.Dispose()
+        bmpR.Dispose()
+        myImageAttr.Dispose()
     End Sub
 
     Private Sub ListBoxContacts_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListBoxContacts.MouseUp

@@ -63,7 +63,7 @@ Public Class frmServices
         Dim y As Integer = 3
         Dim title As String = ""
         ' Clipping keeps each row's drawing inside its own bounds.
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
         If ListBoxServicesOptions.SelectedIndex = e.Index Then
             e.DrawBackground(Color.FromArgb(128, 128, 128))
         Else
@@ -85,6 +85,8 @@ Public Class frmServices
             DrawLine(e)
         End If
         e.Graphics.ResetClip()
+        bitItem.Dispose()
+        img.Dispose()
     End Sub
 
     Private Sub ListBoxServicesOptions_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListBoxServicesOptions.MouseUp

@@ -671,7 +671,7 @@ Public Class frmSettings
         Dim yOffset As Integer = 3
         Dim ItemName As String = ""
 
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
         If (ListBoxOptions.SelectedIndex = e.Index) Then
             e.DrawBackground(Color.FromArgb(128, 128, 128))
         Else
@@ -701,6 +701,9 @@ Public Class frmSettings
         End If
 
         e.Graphics.ResetClip()
+        imgItem.Dispose()
+        picSeperatorLine.Dispose()
+        ip.Dispose()
 
     End Sub
 
@@ -806,7 +809,7 @@ Public Class frmSettings
         Dim xOffset As Integer = 3
         Dim yOffset As Integer = 3
 
-        e.Graphics.Clip = New Region(e.Bounds)
+        e.Graphics.SetClip(e.Bounds)
         If (ListBoxCalls.SelectedIndex = e.Index) Then
             e.DrawBackground(Color.FromArgb(128, 128, 128))
         Else
@@ -831,6 +834,9 @@ Public Class frmSettings
         End If
 
         e.Graphics.ResetClip()
+        imgItem.Dispose()
+        picSeperatorLine.Dispose()
+        ip.Dispose()
 
     End Sub
 
