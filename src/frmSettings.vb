@@ -57,6 +57,9 @@ Public Class frmSettings
             da.Fill(dsCombo, "Data")
         Catch ex As Exception
             ErrorLog.Append(ex.Message, ex.StackTrace)
+            ' The callers read the "Data" table, so a failed fill leaves it empty.
+            dsCombo = New DataSet
+            dsCombo.Tables.Add("Data")
         Finally
             scmd.Dispose()
             sp.Close()
@@ -95,22 +98,26 @@ Public Class frmSettings
             sp.Open()
             scmd = New SqlCeCommand(sSql, sp)
             scmd.CommandType = CommandType.Text
-            scmd.Parameters.AddWithValue("@AudioProtocol", CType(cmbAudioProtocol.SelectedItem, DataRowView)("Text").ToString)
-            scmd.Parameters.AddWithValue("@CallbackType", CType(cmbCallbackType.SelectedItem, DataRowView)("Text").ToString)
-            scmd.Parameters.AddWithValue("@CallIntercept", CType(cmbCallIntercept.SelectedItem, DataRowView)("Text").ToString)
-            scmd.Parameters.AddWithValue("@RouteSelection", CType(cmbRouteSelection.SelectedItem, DataRowView)("Text").ToString)
+            scmd.Parameters.AddWithValue("@AudioProtocol", If(cmbAudioProtocol.SelectedItem Is Nothing, gAudioProtocol, CType(cmbAudioProtocol.SelectedItem, DataRowView)("Text").ToString))
+            scmd.Parameters.AddWithValue("@CallbackType", If(cmbCallbackType.SelectedItem Is Nothing, gCallbackType, CType(cmbCallbackType.SelectedItem, DataRowView)("Text").ToString))
+            scmd.Parameters.AddWithValue("@CallIntercept", If(cmbCallIntercept.SelectedItem Is Nothing, gCallIntercept, CType(cmbCallIntercept.SelectedItem, DataRowView)("Text").ToString))
+            scmd.Parameters.AddWithValue("@RouteSelection", If(cmbRouteSelection.SelectedItem Is Nothing, gRouteSelection, CType(cmbRouteSelection.SelectedItem, DataRowView)("Text").ToString))
             scmd.Parameters.AddWithValue("@CallHistorySize", CInt(sCallHisSize))
             i = scmd.ExecuteNonQuery
         Catch ex As Exception
             ErrorLog.Append(ex.Message, ex.StackTrace)
+            ' Nothing was saved, so the settings in use stay as they were and the screen stays.
+            Cursor.Current = Cursors.Default
+            MessageBox.Show("Settings could not be saved.", gMessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Exit Sub
         Finally
             sp.Close()
         End Try
 
-        gAudioProtocol = CType(cmbAudioProtocol.SelectedItem, DataRowView)("Text").ToString
-        gCallbackType = CType(cmbCallbackType.SelectedItem, DataRowView)("Text").ToString
-        gCallIntercept = CType(cmbCallIntercept.SelectedItem, DataRowView)("Text").ToString
-        gRouteSelection = CType(cmbRouteSelection.SelectedItem, DataRowView)("Text").ToString
+        gAudioProtocol = If(cmbAudioProtocol.SelectedItem Is Nothing, gAudioProtocol, CType(cmbAudioProtocol.SelectedItem, DataRowView)("Text").ToString)
+        gCallbackType = If(cmbCallbackType.SelectedItem Is Nothing, gCallbackType, CType(cmbCallbackType.SelectedItem, DataRowView)("Text").ToString)
+        gCallIntercept = If(cmbCallIntercept.SelectedItem Is Nothing, gCallIntercept, CType(cmbCallIntercept.SelectedItem, DataRowView)("Text").ToString)
+        gRouteSelection = If(cmbRouteSelection.SelectedItem Is Nothing, gRouteSelection, CType(cmbRouteSelection.SelectedItem, DataRowView)("Text").ToString)
         gCallHistorySize = CInt(sCallHisSize)
 
         QuitSettings()
@@ -119,7 +126,6 @@ Public Class frmSettings
     End Sub
 
     Private Sub gfbSaveSettingsLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles gfbSaveSettingsLogin.Click
-        IsUserRegistered = False
         If (Trim(txtLoginId.Text) = "") Then
             MessageBox.Show("Invalid Login Id.", gMessageTitle, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             txtLoginId.Text = ""
@@ -135,6 +141,7 @@ Public Class frmSettings
                 txtPassword.Text = ""
                 txtPassword.Focus()
             Else
+                IsUserRegistered = False
                 gUserName = txtLoginId.Text
                 gPassword = txtPassword.Text
                 gAutoLogin = chkAutoLogin.Checked

@@ -111,6 +111,35 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub CallSettingsOpenAndSaveWhenTheirChoicesCannotBeRead()
+        Run(Sub()
+                If _fSettings IsNot Nothing Then _fSettings.Hide()
+                _fSettings = Nothing
+            End Sub)
+        Dim f As frmSettings = Settings()
+        Dim saved As Object() = Run(Function() New Object() {gCallIntercept, gCallHistorySize})
+        Run(Sub() RunSql("Alter Table U_MetaData Rename To U_MetaData_Off"))
+        Try
+            Tap(f.ListBoxOptions, 1)
+            Run(Sub()
+                    Assert.True(f.pnlSettingsCall.Visible AndAlso Not f.cmbCallIntercept.Visible)
+                    f.txtCallHisSize.Text = "7"
+                End Sub)
+            Click(f.gfbSaveSettingsCall)
+            Assert.True(Run(Function() f.pnlSettingOptions.Visible AndAlso gCallHistorySize = 7 AndAlso gCallIntercept = CStr(saved(0))))
+            Assert.Equal({CStr(saved(0)), "7"}, {Rows("Select CallIntercept From U_Settings")(0)(0).ToString, Rows("Select CallHistorySize From U_Settings")(0)(0).ToString})
+        Finally
+            Run(Sub()
+                    RunSql("Alter Table U_MetaData_Off Rename To U_MetaData")
+                    gCallHistorySize = CInt(saved(1))
+                    RunSql("Update U_Settings Set CallHistorySize = @p0", saved(1))
+                    f.Hide()
+                    _fSettings = Nothing
+                End Sub)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CallForwardTurnsOnAndOffThroughTheServer()
         Dim f As frmSettings = Settings()
         Tap(f.ListBoxOptions, 2)
