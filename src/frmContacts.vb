@@ -78,8 +78,11 @@ Public Class frmContacts
         pnlContactList.Visible = True
         txtSearch.Focus()
 
-        ' Each load opens a fresh session and unbinds the list before the old collection is
-        ' dropped.
+        ' Each load closes the old session, opens a fresh one and unbinds the list before the old
+        ' collection is dropped.
+        If Not outlookSession Is Nothing Then
+            outlookSession.Dispose()
+        End If
         outlookSession = Nothing
         outlookSession = New OutlookSession
         If Not ContactCollObj Is Nothing Then
@@ -100,16 +103,16 @@ Public Class frmContacts
         sStartPart = ""
         If txtSearch.Text <> "" Then
             ' Prefix search as a range. For "ann" the last char 'n' becomes 'o', giving FirstName
-            ' >= "ann" AND < "ano", and the same again in upper case. The search text goes into
-            ' the quotes as typed.
+            ' >= "ann" AND < "ano", and the same again in upper case. A quote in the search text is
+            ' doubled inside the quotes.
             sStartPart = txtSearch.Text.Substring(0, txtSearch.Text.Length - 1)
             nChar = Asc(txtSearch.Text.Substring(txtSearch.Text.Length - 1)) + 1
             sStartChar = Chr(nChar)
             sEndPart = sStartChar.ToString
-            sSelectSQL = "([FirstName] >= """ & txtSearch.Text & """"
-            sSelectSQL = sSelectSQL & " AND [FirstName] < """ & sStartPart & sEndPart & """)"
-            sSelectSQL = sSelectSQL & " OR ([FirstName] >= """ & txtSearch.Text.ToUpper & """"
-            sSelectSQL = sSelectSQL & " AND [FirstName] < """ & sStartPart.ToUpper & sEndPart.ToUpper & """)"
+            sSelectSQL = "([FirstName] >= """ & Replace(txtSearch.Text, """", """""") & """"
+            sSelectSQL = sSelectSQL & " AND [FirstName] < """ & Replace(sStartPart & sEndPart, """", """""") & """)"
+            sSelectSQL = sSelectSQL & " OR ([FirstName] >= """ & Replace(txtSearch.Text.ToUpper, """", """""") & """"
+            sSelectSQL = sSelectSQL & " AND [FirstName] < """ & Replace(sStartPart.ToUpper & sEndPart.ToUpper, """", """""") & """)"
         End If
         ListBoxContacts.Items.Clear()
         'Fill Listbox with Contacts

@@ -12,6 +12,7 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
 
     ''' <summary>The way into the contact store.</summary>
     Public Class OutlookSession
+        Implements IDisposable
 
         Private Shared _storePath As String
 
@@ -31,6 +32,10 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
         End Property
 
         Public ReadOnly Property Contacts() As New ContactFolder()
+
+        ''' <summary>The store file is open only while it is read or written, so nothing is held.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     ''' <summary>The contacts folder; each read of Items loads the store afresh.</summary>

@@ -77,9 +77,11 @@ Public Class ContactsSmsTests
         Assert.Contains("Kettle Pond", Texts(list))
         Assert.False(Run(Function() _fContacts.lblLoading.Visible))
 
-        Run(Sub() _fContacts.txtSearch.Text = "kesx")
-        Assert.Equal("'No matching entries in Phonebook'", Run(Function() _fContacts.lblNoContact.Text))
-        Assert.True(Run(Function() _fContacts.lblNoContact.Visible AndAlso Not list.Visible))
+        For Each search As String In {"kesx", "kes"""}
+            Run(Sub() _fContacts.txtSearch.Text = search)
+            Assert.Equal("'No matching entries in Phonebook'", Run(Function() _fContacts.lblNoContact.Text))
+            Assert.True(Run(Function() _fContacts.lblNoContact.Visible AndAlso Not list.Visible))
+        Next
         Run(Sub() _fContacts.txtSearch.Text = "kes")
         Assert.Equal({"Kestrel One", "Kestrel Two"}, Texts(list))
         Assert.True(Run(Function() list.Visible AndAlso Not _fContacts.lblNoContact.Visible))
