@@ -183,7 +183,7 @@ Public Class frmSMS
 
             If TypeOf str Is Label Then
                 If DirectCast(str, Label).Name = "lblContact" & x Then
-                    sToList = Replace(sToList, ";" & DirectCast(str, Label).Text, "")
+                    sToList = Replace(sToList & ";", ";" & DirectCast(str, Label).Text & ";", ";", 1, 1).TrimEnd(";"c)
                     pnlRecipients.Controls.Item(index).Dispose()
                 End If
             End If
@@ -268,6 +268,9 @@ Public Class frmSMS
             End If
         Catch ex As Exception
             ErrorLog.Append(ex.Message, ex.StackTrace)
+            ' ds no longer holds the "SMS" table the list is bound to, so the list is not drawn
+            ' or tapped.
+            Me.ListBoxMesg.Visible = False
         Finally
             SqlCom.Dispose()
             SqlCon.Close()
@@ -398,6 +401,8 @@ Public Class frmSMS
 
         aUser = Split(sUserIDs, ",")
         For x = 0 To aUser.Length - 1
+            ' A number listed twice is sent once, as sync_SentSMS counts one response a number.
+            If Array.IndexOf(aUser, aUser(x)) < x Then Continue For
 
             ' The count rises before each send. sync_SentSMS shows the report once its response
             ' count reaches this value.
@@ -412,9 +417,9 @@ Public Class frmSMS
     End Sub
     Sub SendTextMessage(ByVal ToNumber As String, ByVal FromNumber As String, ByVal Mesg As String)
 
-        ' Each call adds one more handler and none is removed here, so one response runs
-        ' proxy_SentSMS once for every handler added so far. sync_SentSMS drops the repeats by
-        ' number.
+        ' The form's handler is taken off before it is added, so one response runs proxy_SentSMS
+        ' once; sync_SentSMS takes it off when the batch is complete.
+        RemoveHandler Sipek.Sip.pjsipRegistrar.Instance.SMSSent, AddressOf proxy_SentSMS
         AddHandler Sipek.Sip.pjsipRegistrar.Instance.SMSSent, AddressOf proxy_SentSMS
 
         LogDebugT("SendTextMessage(), smsserver = " & CurrentRegister.smsServer.ToString())
@@ -495,6 +500,7 @@ Public Class frmSMS
         ' written to history and the recipient rows stay.
         If iMesgSendCount = iMesgReceiveCount Then
 
+            RemoveHandler Sipek.Sip.pjsipRegistrar.Instance.SMSSent, AddressOf proxy_SentSMS
             IsUsedSMS = True
 
             ' set regtimer to check the register

@@ -238,6 +238,14 @@ Public Class ContactsSmsTests
         Click(f.gfbInsert)
         Assert.Equal("Fish & chips", Run(Function() f.txtMessage.Text))
         Assert.True(Run(Function() f.pnlMessage.Visible))
+
+        Run(Sub() RunSql("Alter Table U_SMS Rename To U_SMS_Off"))
+        Try
+            Click(f.gfbInsertMessage)
+            Assert.False(Run(Function() f.ListBoxMesg.Visible))
+        Finally
+            Run(Sub() RunSql("Alter Table U_SMS_Off Rename To U_SMS"))
+        End Try
         CloseForm(f)
     End Sub
 
