@@ -153,12 +153,13 @@ Public Class frmUpdate
     End Sub
 
     Public Sub UpdateProgressValue(ByVal sender As Object, ByVal e As System.EventArgs)
-        pbProgress.Value = pbVal
+        pbProgress.Value = Math.Min(pbVal, pbProgress.Maximum)
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
     Public Sub SetProgressMax(ByVal sender As Object, ByVal e As System.EventArgs)
-        pbProgress.Maximum = maxVal
+        ' A server that sends no length gives -1, and the bar keeps its maximum.
+        If maxVal > 0 Then pbProgress.Maximum = maxVal
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
@@ -175,6 +176,7 @@ Public Class frmUpdate
         pbProgress.Visible = True
         Dim sw As System.IO.StreamWriter = Nothing
         sw = New System.IO.StreamWriter(sAppPath + "\update", False, Encoding.UTF8)
+        sw.Close()
         m_req = DirectCast(Net.HttpWebRequest.Create(UpdateUrl), Net.HttpWebRequest)
         m_req.BeginGetResponse(AddressOf ResponseReceived, Nothing)
     End Sub
@@ -187,7 +189,7 @@ Public Class frmUpdate
             pbProgress.Invoke(New EventHandler(AddressOf SetProgressMax))
             m_fs = New FileStream(GetCurrentDirectory() & "\" & sDownloadedFileName, FileMode.Create)
             m_resp.GetResponseStream().BeginRead(dataBuffer, 0, DataBlockSize, AddressOf OnDataRead, Me)
-        Catch ex As Net.WebException
+        Catch ex As Exception
             ErrorLog.Append(ex.Message, ex.StackTrace)
             MessageBox.Show("Error Downloading File")
             IsDownLoading = False
@@ -197,24 +199,41 @@ Public Class frmUpdate
                 ShutDown()
                 Application.Exit()
             Else
-                Me.Close()
+                Invoke(New MethodInvoker(AddressOf Close))
             End If
         End Try
     End Sub
 
     Public Sub OnDataRead(ByVal res As IAsyncResult)
-        Dim bytesRead As Integer = m_resp.GetResponseStream().EndRead(res)
-        m_fs.Write(dataBuffer, 0, bytesRead)
-        pbVal += bytesRead
-        pbProgress.Invoke(New EventHandler(AddressOf UpdateProgressValue))
-        If bytesRead > 0 Then
-            m_resp.GetResponseStream().BeginRead(dataBuffer, 0, _
-                              DataBlockSize, AddressOf OnDataRead, Me)
-        Else
-            m_fs.Close()
-            m_fs = Nothing
-            Invoke(New EventHandler(AddressOf AllDone))
-        End If
+        Try
+            Dim bytesRead As Integer = m_resp.GetResponseStream().EndRead(res)
+            m_fs.Write(dataBuffer, 0, bytesRead)
+            pbVal += bytesRead
+            pbProgress.Invoke(New EventHandler(AddressOf UpdateProgressValue))
+            If bytesRead > 0 Then
+                m_resp.GetResponseStream().BeginRead(dataBuffer, 0, _
+                                  DataBlockSize, AddressOf OnDataRead, Me)
+            Else
+                ' A connection that closes early also ends the reads, short of the length sent.
+                If maxVal > 0 AndAlso pbVal < maxVal Then Throw New IOException("The download ended early.")
+                m_fs.Close()
+                m_fs = Nothing
+                m_resp.Close()
+                Invoke(New EventHandler(AddressOf AllDone))
+            End If
+        Catch ex As Exception
+            ' A broken download keeps no half-written file open; the form closes as on a failed
+            ' start.
+            ErrorLog.Append(ex.Message, ex.StackTrace)
+            If Not m_fs Is Nothing Then
+                m_fs.Close()
+                m_fs = Nothing
+            End If
+            m_resp.Close()
+            MessageBox.Show("Error Downloading File")
+            IsDownLoading = False
+            Invoke(New MethodInvoker(AddressOf Close))
+        End Try
     End Sub
 
     Private Sub AllDone(ByVal sender As Object, ByVal e As System.EventArgs)
