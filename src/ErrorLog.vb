@@ -17,11 +17,11 @@ Public Class ErrorLog
             If FileInformation.Length > 102400 Then FileInformation.Delete()
         End If
 
-        Dim sWriter As New StreamWriter(FilePath, True, System.Text.Encoding.UTF8)
+        Using sWriter As New StreamWriter(FilePath, True, System.Text.Encoding.UTF8)
 
-        ' Fields end in bare line feeds; WriteLine adds one more line end.
-        sWriter.WriteLine(String.Format("-=-=-=-=-=--=-=-" & vbLf & "{0}" & vbLf & "MESSAGE:" & vbLf & "{1}" & vbLf & "STACK TRACE:" & vbLf & "{2}" & vbLf, DateTime.Now.ToString(), [message], [stacktrace]))
-        sWriter.Close()
+            ' Fields end in bare line feeds; WriteLine adds one more line end.
+            sWriter.WriteLine(String.Format("-=-=-=-=-=--=-=-" & vbLf & "{0}" & vbLf & "MESSAGE:" & vbLf & "{1}" & vbLf & "STACK TRACE:" & vbLf & "{2}" & vbLf, DateTime.Now.ToString(), [message], [stacktrace]))
+        End Using
     End Sub
 
     Friend Shared Sub WriteText(ByVal Type As String, ByVal Text As String)
@@ -33,11 +33,11 @@ Public Class ErrorLog
             If FileInformation.Length > 102400 Then FileInformation.Delete()
         End If
 
-        Dim sWriter As New StreamWriter(FilePath, True, System.Text.Encoding.UTF8)
+        Using sWriter As New StreamWriter(FilePath, True, System.Text.Encoding.UTF8)
 
-        ' Information entries carry no timestamp.
-        sWriter.WriteLine(String.Format("-=-=-=-=-=--=-=-" & vbLf & "INFO TYPE:" & vbLf & "{0}" & vbLf & "INFO TEXT:" & vbLf & "{1}" & vbLf, Type, Text))
-        sWriter.Close()
+            ' Information entries carry no timestamp.
+            sWriter.WriteLine(String.Format("-=-=-=-=-=--=-=-" & vbLf & "INFO TYPE:" & vbLf & "{0}" & vbLf & "INFO TEXT:" & vbLf & "{1}" & vbLf, Type, Text))
+        End Using
     End Sub
 
 End Class

@@ -142,6 +142,8 @@ Public Class frmCallLog
 
         Catch ex As Exception
             ErrorLog.Append(ex.Message, ex.StackTrace)
+            ' ds no longer holds the rows the list is bound to, so the list is not drawn or tapped.
+            CallList.Visible = False
         Finally
             cmd.Dispose()
             cn.Close()

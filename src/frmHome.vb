@@ -360,7 +360,7 @@ Public Class frmHome
             _fHome.pnlVoicemail.Visible = False
 
             _fHome.lblLoginStatus.Left = _fHome.lblUserName.Left
-            _fHome.lblLoginStatus.Width += _fHome.lblUserName.Width
+            _fHome.lblLoginStatus.Width = _fHome.pnlLogin.Width - _fHome.lblLoginStatus.Left
             _fHome.lblLoginStatus.TextAlign = ContentAlignment.TopLeft
             _fHome.picServices.Enabled = False '4/10/2007
             _fHome.pnlCall.Visible = False '5/10/2007

@@ -248,6 +248,7 @@ Public Class frmLogin
                 _fHome.VersionInfoTimer.Interval = 5000
                 _fHome.VersionInfoTimer.Enabled = True
             End If
+            Cursor.Current = Cursors.Default
         End If
 
         LogDebugT("Login_Click() END")
