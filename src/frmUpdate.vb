@@ -193,11 +193,14 @@ Public Class frmUpdate
             ErrorLog.Append(ex.Message, ex.StackTrace)
             MessageBox.Show("Error Downloading File")
             IsDownLoading = False
+            ' This runs on the response's thread, so the form's own thread quits or closes it.
             If IsMandatory Then
-                CloseHook()
-                m_LineMonitor.ShutDown()
-                ShutDown()
-                Application.Exit()
+                Invoke(New MethodInvoker(Sub()
+                                             CloseHook()
+                                             m_LineMonitor.ShutDown()
+                                             ShutDown()
+                                             Application.Exit()
+                                         End Sub))
             Else
                 Invoke(New MethodInvoker(AddressOf Close))
             End If

@@ -99,6 +99,15 @@ Public Class UpdateTests
                        Assert.Equal(QuitQuestion, Answer(DialogResult.Yes))
                        Assert.True(Ended())
                    End Sub)
+        ' A mandatory update whose download fails quits too.
+        WithServer("1.0.9.0", "1.0.9.0",
+                   Sub()
+                       Dim f As frmUpdate = OpenFromSettings()
+                       Run(Sub() UpdateUrl = UpdateUrl.Replace(".cab", ".gone"))
+                       Click(f.gfbUpdate)
+                       Assert.Equal("Error Downloading File", Answer())
+                       Assert.True(Ended())
+                   End Sub)
     End Sub
 
     <Fact>
