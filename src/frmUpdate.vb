@@ -225,8 +225,8 @@ Public Class frmUpdate
                 Invoke(New EventHandler(AddressOf AllDone))
             End If
         Catch ex As Exception
-            ' A broken download keeps no half-written file open; the form closes as on a failed
-            ' start.
+            ' A broken download keeps no half-written file open; the form closes, and for a mandatory
+            ' update its closing asks whether to quit.
             ErrorLog.Append(ex.Message, ex.StackTrace)
             If Not m_fs Is Nothing Then
                 m_fs.Close()
