@@ -31,7 +31,7 @@ Public Class frmCallLog
     Private m_itemDetailBrush As Brush = New SolidBrush(Color.FromArgb(224, 224, 224))
     Private m_linePen As Pen = New Pen(Color.FromArgb(180, 180, 180))
     Private m_TitleHeight As Integer = 0
-    Private Flag As Boolean = False
+    Private bCallPlaced As Boolean = False
     Public Sub New()
 
         ' This call is required by the Windows Form Designer.
@@ -67,14 +67,14 @@ Public Class frmCallLog
     End Sub
 
     ''' <summary>
-    ''' Flag is set only after a redial from this list. The next time this form gets focus, focus
-    ''' goes to the call form instead.
+    ''' bCallPlaced is set only after a redial from this list. The next time this form gets focus,
+    ''' focus goes to the call form instead.
     ''' </summary>
     Private Sub frmCallLog_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
-        If Flag Then
+        If bCallPlaced Then
             If _fCall IsNot Nothing Then
                 _fCall.Focus()
-                Flag = False
+                bCallPlaced = False
             End If
         End If
     End Sub
@@ -307,7 +307,7 @@ Public Class frmCallLog
         ' The number is stored on the home form before CreateCall, which receives the same value.
         _fHome.sNumberToCall = ds.Tables(0).Rows(CallList.SelectedIndex)("CalledNumber").ToString
         CreateCall(_fHome.sNumberToCall, (ds.Tables(0).Rows(CallList.SelectedIndex)("CalledName").ToString))
-        Flag = True
+        bCallPlaced = True
     End Sub
 
 End Class

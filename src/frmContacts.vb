@@ -20,7 +20,7 @@ Public Class frmContacts
     ''' </summary>
     Private sReturn(0) As String
     Private sReturnType() As String
-    Private Flag As Boolean = False
+    Private bCallPlaced As Boolean = False
 
     Private IsLoaded As Boolean = False
 
@@ -49,11 +49,11 @@ Public Class frmContacts
     End Sub
 
     Private Sub frmContacts_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
-        ' Flag is set after a call was placed from here. The first focus afterwards hands focus on
-        ' to the call window, once.
-        If Flag AndAlso Not _fCall Is Nothing Then
+        ' bCallPlaced is set after a call was placed from here. The first focus afterwards hands
+        ' focus on to the call window, once.
+        If bCallPlaced AndAlso Not _fCall Is Nothing Then
             _fCall.Focus()
-            Flag = False
+            bCallPlaced = False
         End If
     End Sub
 
@@ -459,13 +459,13 @@ Public Class frmContacts
                 _fSMS.sNumberType = sNumberType(ListBoxContactCallOptions.SelectedIndex - iCallOptionCount)
                 _fSMS.ShowDialog()
             Else
-                ' The contacts form is hidden before the call window opens. Flag makes the next
+                ' The contacts form is hidden before the call window opens. bCallPlaced makes the next
                 ' focus here pass straight on to that window.
                 _fContacts.Hide()
                 _fHome.sNumberToCall = sReturn(ListBoxContactCallOptions.SelectedIndex)
                 'Show call window
                 CreateCall(_fHome.sNumberToCall, strContactName)
-                Flag = True
+                bCallPlaced = True
             End If
         End If
     End Sub

@@ -14,7 +14,7 @@ Public Class frmHome
     ''' Set after a call is placed from the option list. The next GotFocus on this form passes focus
     ''' to the call form once and then clears the flag.
     ''' </summary>
-    Dim Flag As Boolean = False 'flag to call after dismiss from MSG
+    Dim bCallPlaced As Boolean = False 'flag to call after dismiss from MSG
 
     Private Sub frmHome_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' The default button is No, so an accidental confirm does not quit.
@@ -42,10 +42,10 @@ Public Class frmHome
     End Sub
 
     Private Sub frmHome_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
-        If Flag Then
+        If bCallPlaced Then
             If Not _fCall Is Nothing Then
                 _fCall.Focus()
-                Flag = False
+                bCallPlaced = False
             End If
         End If
     End Sub
@@ -484,7 +484,7 @@ Public Class frmHome
                     Call_Click()
                     ' Set after Call_Click so that when focus returns here it is handed to the
                     ' call form.
-                    Flag = True
+                    bCallPlaced = True
 
                 Case 1
                     SaveToPhonebook_Click()

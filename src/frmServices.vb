@@ -5,7 +5,7 @@ Public Class frmServices
     Private m_itemTitleFont As New Font(FontUsed, 13, FontStyle.Regular)
     Private m_itemTitleBrush As Brush = New SolidBrush(Color.FromArgb(224, 224, 224))
     Private m_TitleHeight As Integer = 0
-    Dim Flag As Boolean = False
+    Dim bCallPlaced As Boolean = False
 
 
     Public Sub New()
@@ -46,13 +46,13 @@ Public Class frmServices
 
     ''' <summary>
     ''' Set after a call is placed from this screen. The next time this form gets focus, focus
-    ''' passes to the call screen. Flag stays set until _fCall exists.
+    ''' passes to the call screen. bCallPlaced stays set until _fCall exists.
     ''' </summary>
     Private Sub frmServices_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
-        If Flag Then
+        If bCallPlaced Then
             If Not _fCall Is Nothing Then
                 _fCall.Focus()
-                Flag = False
+                bCallPlaced = False
             End If
         End If
     End Sub
@@ -98,12 +98,12 @@ Public Class frmServices
                         _fServices.Hide()
                         _fHome.sNumberToCall = "2102"
                         CreateCall(_fHome.sNumberToCall, "Devotional")
-                        Flag = True
+                        bCallPlaced = True
                     Case 1
                         _fServices.Hide()
                         _fHome.sNumberToCall = "2101"
                         CreateCall(_fHome.sNumberToCall, "Music")
-                        Flag = True
+                        bCallPlaced = True
                 End Select
             End If
         End If
