@@ -137,8 +137,6 @@ Public Class frmCall
         End If
     End Sub
     Private Sub TimerCallDuration_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerCallDuration.Tick
-        Dim temp As String = ""
-        Dim d_string As String = ""
         Dim dDate As Date
         gCallDuration = gCallDuration + 1
         If IsOutGoingCall Then
@@ -175,8 +173,6 @@ Public Class frmCall
     End Sub
 
     Private Sub TimerIncoming_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerIncoming.Tick
-        Dim temp As String = ""
-        Dim d_string As String = ""
         Dim dDate As Date
         gCallDuration += 1
         If IsIncomingCall Then
@@ -266,14 +262,14 @@ Public Class frmCall
         m_req.ContentLength = PostString.Length
         m_req.ContentType = "application/x-www-form-urlencoded"
         m_req.Timeout = 15000
-        LogDebugT("PostCallbackWebData(), addr=" & m_req.Address.AbsoluteUri.ToString)
+        LogDebugT("PostCallbackWebData(), addr=" & m_req.Address.AbsoluteUri)
         Try
             objRequestWriter = New IO.StreamWriter(m_req.GetRequestStream())
             objRequestWriter.Write(PostString)
             LogDebugT("PostCallbackWebData(), poststring length=" & PostString.Length.ToString)
             objRequestWriter.Close()
 
-            m_resp = CType(CType(m_req.GetResponse(), Net.HttpWebResponse), Net.HttpWebResponse)
+            m_resp = CType(m_req.GetResponse(), Net.HttpWebResponse)
             objResponseReader = New IO.StreamReader(m_resp.GetResponseStream())
             buf = objResponseReader.ReadToEnd
             LogDebugT("PostCallbackWebData(), buf = [" & buf & "]")
@@ -292,7 +288,7 @@ Public Class frmCall
         If Not objRequestWriter Is Nothing Then
             objRequestWriter.Close()
         End If
-        LogDebugT("PostCallbackWebData() END, result=" & result.ToString)
+        LogDebugT("PostCallbackWebData() END, result=" & result)
         Return result
     End Function
 
@@ -325,8 +321,8 @@ Public Class frmCall
     Private Sub ListBoxCallType_DrawItem(ByVal sender As Object, ByVal e As OpenNETCF.Windows.Forms.DrawItemEventArgs) Handles ListBoxCallType.DrawItem
         Dim imgattr As ImageAttributes = New ImageAttributes
         Dim img As Bitmap
-        Dim iscaled As Int32 = 3
-        Dim ILSeparatorLineScale As Int32 = 3
+        Dim xOffset As Int32 = 3
+        Dim yOffset As Int32 = 3
         Dim outImage As Bitmap
         Dim CallType As String = ""
         ' Drawing is clipped to the item so it cannot spill onto neighbours; the clip is reset on
@@ -349,9 +345,9 @@ Public Class frmCall
             GoTo SkipDraw
         End If
         Dim rect As Rectangle
-        rect = New Rectangle(e.Bounds.Left + iscaled, e.Bounds.Top + ILSeparatorLineScale, img.Width, img.Height)
+        rect = New Rectangle(e.Bounds.Left + xOffset, e.Bounds.Top + yOffset, img.Width, img.Height)
         e.Graphics.DrawImage(img, rect, 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, imgattr)
-        e.Graphics.DrawString(CallType, m_itemTitleFont, m_itemTitleBrush, e.Bounds.Left + iscaled + img.Width + 10, e.Bounds.Top + ILSeparatorLineScale)
+        e.Graphics.DrawString(CallType, m_itemTitleFont, m_itemTitleBrush, e.Bounds.Left + xOffset + img.Width + 10, e.Bounds.Top + yOffset)
         DrawLine(e)
 SkipDraw:
         e.Graphics.ResetClip()
