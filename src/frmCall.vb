@@ -323,7 +323,7 @@ Public Class frmCall
         Dim img As Bitmap
         Dim xOffset As Int32 = 3
         Dim yOffset As Int32 = 3
-        Dim outImage As Bitmap
+        Dim separator As Bitmap
         Dim CallType As String = ""
         ' Drawing is clipped to the item so it cannot spill onto neighbours; the clip is reset on
         ' both paths at SkipDraw.
@@ -335,7 +335,7 @@ Public Class frmCall
         End If
         CallType = Trim(CallOptions(e.Index))
         img = New Bitmap(20, 20)
-        outImage = New Bitmap(sAppPath & "/Images/list_separator_line.png")
+        separator = New Bitmap(sAppPath & "/Images/list_separator_line.png")
         imgattr.SetColorKey(img.GetPixel(0, 0), img.GetPixel(0, 0))
         ' The title height is measured once, from the first item drawn, and reused after that.
         If m_TitleHeight = 0 Then
@@ -352,7 +352,7 @@ Public Class frmCall
 SkipDraw:
         e.Graphics.ResetClip()
         img.Dispose()
-        outImage.Dispose()
+        separator.Dispose()
         imgattr.Dispose()
     End Sub
 

@@ -231,7 +231,7 @@ Public Class frmContacts
     Private Sub ListBoxContacts_DrawItem(ByVal sender As Object, ByVal e As OpenNETCF.Windows.Forms.DrawItemEventArgs) Handles ListBoxContacts.DrawItem
         Dim imageAttr As New ImageAttributes()
         Dim imgNumber As Bitmap
-        Dim imgSelect As Bitmap
+        Dim separator As Bitmap
         Dim deltaX As Integer
         Dim deltaY As Integer
         Dim strName As String
@@ -248,7 +248,7 @@ Public Class frmContacts
         End If
         strName = ListBoxContacts.Items(e.Index).Text
         imgNumber = New Bitmap(1, 1)
-        imgSelect = New Bitmap(sAppPath & "/Images/list_separator_line.png")
+        separator = New Bitmap(sAppPath & "/Images/list_separator_line.png")
         Dim nColor As Color = imgNumber.GetPixel(0, 0)
         imageAttr.SetColorKey(nColor, nColor)
         ' Measured on the first item drawn and then kept. The field is shared with the call
@@ -266,7 +266,7 @@ Public Class frmContacts
         End If
         e.Graphics.ResetClip()
         imgNumber.Dispose()
-        imgSelect.Dispose()
+        separator.Dispose()
         imageAttr.Dispose()
 
     End Sub
@@ -393,7 +393,7 @@ Public Class frmContacts
     Private Sub ListBoxContactCallOptions_DrawItem(ByVal sender As Object, ByVal e As OpenNETCF.Windows.Forms.DrawItemEventArgs) Handles ListBoxContactCallOptions.DrawItem
         Dim imageAttr As New ImageAttributes()
         Dim imgNumber As Bitmap
-        Dim imgSelect As Bitmap
+        Dim separator As Bitmap
         Dim DrawArea As Rectangle
         Dim deltaX As Integer
         Dim deltaY As Integer
@@ -420,7 +420,7 @@ Public Class frmContacts
             strNumber = "Call " & sNumberType(e.Index) & " " & ListBoxContactCallOptions.Items(e.Index).Text
             imgNumber = New Bitmap(sAppPath & "/Images/list_call" & sVGA & ".png")
         End If
-        imgSelect = New Bitmap(sAppPath & "/Images/list_separator_line.png")
+        separator = New Bitmap(sAppPath & "/Images/list_separator_line.png")
         ' The colour of the image's top-left pixel is drawn as transparent.
         Dim nColor As Color = imgNumber.GetPixel(0, 0)
         imageAttr.SetColorKey(nColor, nColor)
@@ -437,7 +437,7 @@ Public Class frmContacts
         End If
         e.Graphics.ResetClip()
         imgNumber.Dispose()
-        imgSelect.Dispose()
+        separator.Dispose()
         imageAttr.Dispose()
 
     End Sub

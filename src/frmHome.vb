@@ -412,7 +412,7 @@ Public Class frmHome
     Private Sub ListBoxCallOption_DrawItem(ByVal sender As Object, ByVal e As OpenNETCF.Windows.Forms.DrawItemEventArgs) Handles ListBoxCallOption.DrawItem
 
         Dim imageAttributes As New System.Drawing.Imaging.ImageAttributes()
-        Dim Bmp2 As Bitmap
+        Dim separator As Bitmap
         Dim itemBitMap As Bitmap
         Dim ItemRect As Rectangle
         Dim LeftMargin, TopMargin As Integer
@@ -443,7 +443,7 @@ Public Class frmHome
                 itemBitMap = New Bitmap(sAppPath & "/Images/list_sms" & sVGA & ".png")
         End Select
 
-        Bmp2 = New Bitmap(sAppPath & "/Images/list_separator_line.png")
+        separator = New Bitmap(sAppPath & "/Images/list_separator_line.png")
 
         ' The top-left pixel of each icon is taken as the transparent colour.
         Dim c As Color = itemBitMap.GetPixel(0, 0)
@@ -469,7 +469,7 @@ Public Class frmHome
 
         e.Graphics.ResetClip()
         itemBitMap.Dispose()
-        Bmp2.Dispose()
+        separator.Dispose()
         imageAttributes.Dispose()
 
     End Sub

@@ -785,10 +785,10 @@ Public Class frmSMS
         sMesgSent = CDate(ds.Tables("SMS").Rows(e.Index).Item("Text_Time")).ToString("dd-MMM-yy hh:mm tt")
 
 
-        Dim bmpNi As New Bitmap(sAppPath & "/Images/list_sms" & sVGA & ".png")
-        Dim bmpR As New Bitmap(sAppPath & "/Images/list_separator_line.png")
+        Dim bmpIcon As New Bitmap(sAppPath & "/Images/list_sms" & sVGA & ".png")
+        Dim separator As New Bitmap(sAppPath & "/Images/list_separator_line.png")
         ' The icon's top-left pixel colour is keyed out, so that colour draws as transparent.
-        Dim c As Color = bmpNi.GetPixel(0, 0)
+        Dim c As Color = bmpIcon.GetPixel(0, 0)
 
         myImageAttr.SetColorKey(c, c)
 
@@ -806,18 +806,18 @@ Public Class frmSMS
 
 
         If e.Index <= ListBoxMesg.Items.Count - 1 Then
-            Dim imgRec As System.Drawing.Rectangle = New System.Drawing.Rectangle(e.Bounds.Left + TextOffSetX, e.Bounds.Top + TextOffSetY, bmpNi.Width, bmpNi.Height)
-            e.Graphics.DrawImage(bmpNi, imgRec, 0, 0, bmpNi.Width, bmpNi.Height, GraphicsUnit.Pixel, myImageAttr)
-            e.Graphics.DrawString(sMesgText, m_itemTitleFont, m_itemTitleBrush, e.Bounds.Left + TextOffSetX + bmpNi.Width + 10, e.Bounds.Top + TextOffSetY)
-            e.Graphics.DrawString(sMesgFrom, m_itemDetailFont, m_itemDetailBrush, e.Bounds.Left + TextOffSetX + bmpNi.Width + 10, e.Bounds.Top + TextOffSetY + 1 + m_TitleHeight)
-            e.Graphics.DrawString(sMesgSent, m_itemDetailFont, m_itemDetailBrush, e.Bounds.Left + TextOffSetX + bmpNi.Width + 10, e.Bounds.Top + TextOffSetY + 1 + m_TitleHeight + 1 + m_RecieverHeight)
+            Dim imgRec As System.Drawing.Rectangle = New System.Drawing.Rectangle(e.Bounds.Left + TextOffSetX, e.Bounds.Top + TextOffSetY, bmpIcon.Width, bmpIcon.Height)
+            e.Graphics.DrawImage(bmpIcon, imgRec, 0, 0, bmpIcon.Width, bmpIcon.Height, GraphicsUnit.Pixel, myImageAttr)
+            e.Graphics.DrawString(sMesgText, m_itemTitleFont, m_itemTitleBrush, e.Bounds.Left + TextOffSetX + bmpIcon.Width + 10, e.Bounds.Top + TextOffSetY)
+            e.Graphics.DrawString(sMesgFrom, m_itemDetailFont, m_itemDetailBrush, e.Bounds.Left + TextOffSetX + bmpIcon.Width + 10, e.Bounds.Top + TextOffSetY + 1 + m_TitleHeight)
+            e.Graphics.DrawString(sMesgSent, m_itemDetailFont, m_itemDetailBrush, e.Bounds.Left + TextOffSetX + bmpIcon.Width + 10, e.Bounds.Top + TextOffSetY + 1 + m_TitleHeight + 1 + m_RecieverHeight)
             DrawLine(e)
 
         End If
 
         e.Graphics.ResetClip()
-        bmpNi.Dispose()
-        bmpR.Dispose()
+        bmpIcon.Dispose()
+        separator.Dispose()
         myImageAttr.Dispose()
     End Sub
 
@@ -838,9 +838,9 @@ Public Class frmSMS
 
         sMesgText = ListBoxContacts.Items(e.Index).Text
 
-        Dim bmpCar As New Bitmap(1, 1)
-        Dim bmpR As New Bitmap(sAppPath & "/Images/list_separator_line.png")
-        Dim c As Color = bmpCar.GetPixel(0, 0)
+        Dim bmpIcon As New Bitmap(1, 1)
+        Dim separator As New Bitmap(sAppPath & "/Images/list_separator_line.png")
+        Dim c As Color = bmpIcon.GetPixel(0, 0)
 
         myImageAttr.SetColorKey(c, c)
 
@@ -849,15 +849,15 @@ Public Class frmSMS
         End If
 
         If e.Index <= ListBoxContacts.Items.Count - 1 Then
-            ' bmpCar is 1 px wide, so text starts at Left + 3 + 1 + 10 = 14.
-            e.Graphics.DrawString(sMesgText, m_itemTitleFont, m_itemTitleBrush, e.Bounds.Left + TextOffSetX + bmpCar.Width + 10, e.Bounds.Top + TextOffSetY)
+            ' bmpIcon is 1 px wide, so text starts at Left + 3 + 1 + 10 = 14.
+            e.Graphics.DrawString(sMesgText, m_itemTitleFont, m_itemTitleBrush, e.Bounds.Left + TextOffSetX + bmpIcon.Width + 10, e.Bounds.Top + TextOffSetY)
             DrawLine(e)
         End If
 
 
         e.Graphics.ResetClip()
-        bmpCar.Dispose()
-        bmpR.Dispose()
+        bmpIcon.Dispose()
+        separator.Dispose()
         myImageAttr.Dispose()
     End Sub
 
