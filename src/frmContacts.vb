@@ -169,17 +169,17 @@ Public Class frmContacts
 
 
         Dim screens As Screen = Screen.PrimaryScreen
-        Dim nMiusVal As Integer = 26
+        Dim nMinusVal As Integer = 26
         Dim nBottomMargin As Integer = 4
         ' Screens over 700 high get larger offsets. E.g. a working area of 294 gives a form height
         ' of 268. The bar then sits at 268-48 = 220 and the icons at 268-40-4 = 224, as in the
         ' designer.
         If screens.WorkingArea.Height > 700 Then
-            nMiusVal = 55
+            nMinusVal = 55
             nBottomMargin = 7
         End If
 
-        Dim itemp As Integer = screens.WorkingArea.Height - nMiusVal
+        Dim itemp As Integer = screens.WorkingArea.Height - nMinusVal
         Me.Height = itemp
 
         PictureBox1.Location = New System.Drawing.Point(0, itemp - PictureBox1.Height)
@@ -193,8 +193,8 @@ Public Class frmContacts
         pnlContactList.Height = PictureBox1.Top - pnlContactList.Top - 10
         ListBoxContacts.Height = pnlContactList.Height
 
-        lblLoading.Top = CType(CType((pnlContactList.ClientRectangle.Height), Double) / 2 - (CType(lblLoading.Height, Double) / 2), Integer)
-        lblLoading.Left = CType(CType((pnlContactList.ClientRectangle.Width), Double) / 2 - (CType(lblLoading.Width, Double) / 2), Integer)
+        lblLoading.Top = pnlContactList.ClientRectangle.Height / 2 - lblLoading.Height / 2
+        lblLoading.Left = pnlContactList.ClientRectangle.Width / 2 - lblLoading.Width / 2
         ' GetHeader and the Closing handler rely on the title being BrandName, a space, then the
         ' view name.
         Me.Text = BrandName & " Contacts"
