@@ -95,7 +95,7 @@ Public Class frmSMS
     End Sub
 
     Private Sub picEnterRecipient_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picEnterRecipient.Click
-        If CStr(txtSMSNumber.Text) = "" Then
+        If txtSMSNumber.Text = "" Then
             MessageBox.Show("Enter contact number.", gMessageTitle)
             Exit Sub
         End If
@@ -651,14 +651,14 @@ Public Class frmSMS
         Dim index As Integer
         Dim sSearchName As String = sName
         Dim RecipientDetail As Struct_RecipientDetails
-        Dim RecipientDetail2 As Struct_RecipientDetails = New Struct_RecipientDetails()
+        Dim EmptyRecipientDetail As Struct_RecipientDetails = New Struct_RecipientDetails()
 
         For index = pnlRecipients.Controls.Count - 1 To 0 Step -1
             Str = pnlRecipients.Controls.Item(index)
 
             If TypeOf Str Is Label Then
                 Dim oTag As Object = DirectCast(Str, Label).Tag
-                RecipientDetail = If(oTag Is Nothing, RecipientDetail2, CType(oTag, Struct_RecipientDetails))
+                RecipientDetail = If(oTag Is Nothing, EmptyRecipientDetail, CType(oTag, Struct_RecipientDetails))
 
                 If CheckName = True Then
                     If sName = RecipientDetail.sRecipientName Then
