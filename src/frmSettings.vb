@@ -673,7 +673,7 @@ Public Class frmSettings
 
     Private Sub ListBoxOptions_DrawItem(ByVal sender As Object, ByVal e As OpenNETCF.Windows.Forms.DrawItemEventArgs) Handles ListBoxOptions.DrawItem
         Dim ip As New System.Drawing.Imaging.ImageAttributes()
-        Dim clipRegion As System.Drawing.Rectangle
+        Dim itemRect As System.Drawing.Rectangle
         Dim xOffset As Integer = 3
         Dim yOffset As Integer = 3
         Dim ItemName As String = ""
@@ -700,8 +700,8 @@ Public Class frmSettings
 
         If (e.Index <= ListBoxOptions.Items.Count - 1) Then
 
-            clipRegion = New Rectangle(e.Bounds.Left + xOffset, e.Bounds.Top + yOffset, imgItem.Width, imgItem.Height)
-            e.Graphics.DrawImage(imgItem, clipRegion, 0, 0, imgItem.Width, imgItem.Height, GraphicsUnit.Pixel, ip)
+            itemRect = New Rectangle(e.Bounds.Left + xOffset, e.Bounds.Top + yOffset, imgItem.Width, imgItem.Height)
+            e.Graphics.DrawImage(imgItem, itemRect, 0, 0, imgItem.Width, imgItem.Height, GraphicsUnit.Pixel, ip)
             e.Graphics.DrawString(ItemName, m_itemTitleFont, m_itemTitleBrush, e.Bounds.Left + xOffset + imgItem.Width + 10, e.Bounds.Top + yOffset)
 
             DrawLine(e)
