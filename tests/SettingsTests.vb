@@ -19,6 +19,18 @@ Public Class SettingsTests
         Return text
     End Function
 
+    ''' <summary>Presses the button with the login the test set, then puts alice's login back.</summary>
+    Private Shared Function PressThenRestoreAlice(ByVal button As Control) As String
+        Try
+            Return Press(button)
+        Finally
+            Run(Sub()
+                    gUserName = "alice"
+                    gPassword = "secret"
+                End Sub)
+        End Try
+    End Function
+
     Private Shared Function Balance() As Decimal
         Return Decimal.Parse(Run(Function() _fHome.lblBalance.Text), CultureInfo.InvariantCulture)
     End Function
@@ -172,14 +184,7 @@ Public Class SettingsTests
                     f.chkCallForward.Checked = True
                     f.txtCallforward.Text = c(2)
                 End Sub)
-            Try
-                Assert.Equal(c(3), Press(f.gfbSaveCallForward))
-            Finally
-                Run(Sub()
-                        gUserName = "alice"
-                        gPassword = "secret"
-                    End Sub)
-            End Try
+            Assert.Equal(c(3), PressThenRestoreAlice(f.gfbSaveCallForward))
         Next
         Click(Run(Function() _fHome.picSettings))
         Tap(f.ListBoxOptions, 2)
@@ -251,14 +256,7 @@ Public Class SettingsTests
                 f.txtAccountId.Text = "alice"
                 f.txtFundAmount.Text = "1"
             End Sub)
-        Try
-            Assert.Equal("Fund transfer successfully.", Press(f.gfbFundTransfer))
-        Finally
-            Run(Sub()
-                    gUserName = "alice"
-                    gPassword = "secret"
-                End Sub)
-        End Try
+        Assert.Equal("Fund transfer successfully.", PressThenRestoreAlice(f.gfbFundTransfer))
         Assert.True(WaitFor(Function() Balance() = before - 0.5D))
     End Sub
 
